@@ -1,9 +1,9 @@
 Imports System.Runtime.CompilerServices
-Imports ISH
-Imports ISH.XMLStructure
+Imports TORTERIO
+Imports TORTERIO.XMLStructure
 Imports System.Xml
 Imports System.Xml.XPath
-Imports ISH.BLL
+Imports TORTERIO.BLL
 
 ''' <summary>
 ''' Shared data access for cost centers and their property assignments. Every method catches its own
@@ -14,7 +14,7 @@ Public Class DBLayer
 
     '----------------------------------------------------------------------
     'Abfrage für die Kosten
-    Public Shared Function GetAlleKostenstellen(ByVal ds As ISHDataSource) As DataTable
+    Public Shared Function GetAlleKostenstellen(ByVal ds As TORTERIODataSource) As DataTable
         Try
             Dim strSQL As String
             ' The subquery with FOR XML PATH('') and [text()] joins every assigned
@@ -30,7 +30,7 @@ Public Class DBLayer
         End Try
     End Function
     '----------------------------------------------------------------------
-    Public Shared Function GetAlleKostenstellen(ByVal ds As ISHDataSource, ByVal GueltigBis As Date) As DataTable
+    Public Shared Function GetAlleKostenstellen(ByVal ds As TORTERIODataSource, ByVal GueltigBis As Date) As DataTable
         Try
             Dim strSQL As String
             strSQL = "Select *,(Select Wirtschaftskoerper + ',' as  [text()] from T_KOSTEN_LIEGENSCHAFT kolieg left join T_LIEGENSCHAFT lieg on lieg.LIEGID =  rkvid where kolieg.KostenID = T_KOSTEN.id FOR XML path('')) as wirtschaftskoerper " & vbCrLf
@@ -46,7 +46,7 @@ Public Class DBLayer
         End Try
     End Function
 
-    Public Shared Function GetAlleKostenstellenByDatum(ByVal ds As ISHDataSource, ByVal abDate As Date, ByVal bisDate As Date) As DataTable
+    Public Shared Function GetAlleKostenstellenByDatum(ByVal ds As TORTERIODataSource, ByVal abDate As Date, ByVal bisDate As Date) As DataTable
         Try
             Dim strSQL As String
             ' This returns cost centers valid over the whole range: started on or before abDate
@@ -64,7 +64,7 @@ Public Class DBLayer
         End Try
     End Function
     '----------------------------------------------------------------------
-    Public Shared Function InsertKostenstelleByID(ByVal ds As ISHDataSource, ByVal KostenstellenId As String) As Boolean
+    Public Shared Function InsertKostenstelleByID(ByVal ds As TORTERIODataSource, ByVal KostenstellenId As String) As Boolean
         Try
             Dim strSQL As String
             strSQL = "select id from t_kosten where id=@id"
@@ -91,7 +91,7 @@ Public Class DBLayer
     End Function
 
     '----------------------------------------------------------------------
-    Public Shared Function InsertUpdateKostenstelle(ByVal ds As ISHDataSource, ByVal dr As DataRow, ByVal Ins As Boolean, ByVal FromImport As Boolean, ByVal StellenKostenID As Integer) As Boolean
+    Public Shared Function InsertUpdateKostenstelle(ByVal ds As TORTERIODataSource, ByVal dr As DataRow, ByVal Ins As Boolean, ByVal FromImport As Boolean, ByVal StellenKostenID As Integer) As Boolean
         Try
             Dim kostenId As Object = dr("ID")
             Dim strSQL As String
@@ -140,7 +140,7 @@ Public Class DBLayer
         End Try
     End Function
     '-----------------------------------------------------------------------
-    Public Shared Function DeleteKostenstelleByID(ByVal ds As ISHDataSource, ByVal KostenstellenID As String) As Boolean
+    Public Shared Function DeleteKostenstelleByID(ByVal ds As TORTERIODataSource, ByVal KostenstellenID As String) As Boolean
         Try
             Dim strSQL As String = ""
             ' Retiring keeps the row and sets gültigbis to the server's current date. Queries
@@ -156,7 +156,7 @@ Public Class DBLayer
 
     End Function
     '------------------------------------------------------------------------
-    Public Shared Function DeleteKostenstelleAlle(ByVal ds As ISHDataSource) As Boolean
+    Public Shared Function DeleteKostenstelleAlle(ByVal ds As TORTERIODataSource) As Boolean
         Try
             Dim strSQL As String = ""
             ' There is no WHERE clause, so every cost center row is removed. Rows in
@@ -171,7 +171,7 @@ Public Class DBLayer
 
     End Function
 
-    Public Shared Function InsertKostenstelleImport(ByVal ds As ISHDataSource, ByVal dr As DataRow) As Boolean
+    Public Shared Function InsertKostenstelleImport(ByVal ds As TORTERIODataSource, ByVal dr As DataRow) As Boolean
         Try
 
             Dim mng As InsertUpateManager = New InsertUpateManager(ds, "T_KOSTEN")
@@ -198,7 +198,7 @@ Public Class DBLayer
     End Function
 
     '----------------------------------------------------------------------
-    Public Shared Function DeleteKostenstelleLiegenschaftszuweisung(ByVal ds As ISHDataSource, ByVal KostenID As String) As Boolean
+    Public Shared Function DeleteKostenstelleLiegenschaftszuweisung(ByVal ds As TORTERIODataSource, ByVal KostenID As String) As Boolean
         Try
             Dim strSQL As String = ""
             ' Removes every property assignment of this cost center.
@@ -213,7 +213,7 @@ Public Class DBLayer
     End Function
 
     '----------------------------------------------------------------------
-    Public Shared Function DeleteLiegenschaftKostenstellezuweisung(ByVal ds As ISHDataSource, ByVal rkvid As String) As Boolean
+    Public Shared Function DeleteLiegenschaftKostenstellezuweisung(ByVal ds As TORTERIODataSource, ByVal rkvid As String) As Boolean
         Try
             Dim strSQL As String = ""
             ' Removes every cost center assignment of this property.
@@ -228,7 +228,7 @@ Public Class DBLayer
     End Function
 
     '----------------------------------------------------------------------
-    Public Shared Function InsertKostenstelleLiegenschaftszuweisung(ByVal ds As ISHDataSource, ByVal KostenID As String, ByVal RKVID As String, ByVal HID As String) As Boolean
+    Public Shared Function InsertKostenstelleLiegenschaftszuweisung(ByVal ds As TORTERIODataSource, ByVal KostenID As String, ByVal RKVID As String, ByVal HID As String) As Boolean
         Try
             Dim mng As InsertUpateManager = New InsertUpateManager(ds, "T_KOSTEN_LIEGENSCHAFT")
             mng.AddDataParameter("kostenid", KostenID)
@@ -237,7 +237,7 @@ Public Class DBLayer
             If RKVID <> String.Empty Then mng.AddDataParameter("rkvid", RKVID)
             If HID <> String.Empty Then mng.AddDataParameter("hid", HID)
             ' Records the creating user and the local client time.
-            mng.AddDataParameter("cruid", LROOESecurityProvider.CurrentUser.ID)
+            mng.AddDataParameter("cruid", DRARALIOSecurityProvider.CurrentUser.ID)
             mng.AddDataParameter("CRDAT", DateAndTime.Now)
             mng.PerformInsert()
             Return True
@@ -248,7 +248,7 @@ Public Class DBLayer
     End Function
 
     '----------------------------------------------------------------------
-    Public Shared Function GetLiegenschaftenToKostenstellen(ByVal ds As ISHDataSource, ByVal Kostenstelle As String) As DataTable
+    Public Shared Function GetLiegenschaftenToKostenstellen(ByVal ds As TORTERIODataSource, ByVal Kostenstelle As String) As DataTable
         Try
             Dim strSQL As String
             strSQL = "select lieg.Wirtschaftskoerper,lieg.LIEGID,kolieg.KostenID," & vbCrLf
@@ -271,7 +271,7 @@ Public Class DBLayer
     End Function
 
     '----------------------------------------------------------------------
-    Public Shared Function GetKostenstellenToLiegenschaft(ByVal ds As ISHDataSource, ByVal rkvid As String) As DataTable
+    Public Shared Function GetKostenstellenToLiegenschaft(ByVal ds As TORTERIODataSource, ByVal rkvid As String) As DataTable
         Try
             Dim strSql As String
             strSql = "select id,OGROUP,UGROUP,NAME ," & vbCrLf
@@ -292,7 +292,7 @@ Public Class DBLayer
         End Try
     End Function
 
-    Public Shared Function GetRoomDataByRKVID(ByVal ds As ISHDataSource, ByVal rkvid As String) As DataRow
+    Public Shared Function GetRoomDataByRKVID(ByVal ds As TORTERIODataSource, ByVal rkvid As String) As DataRow
 
         Try
             Dim strSQL As String = "select * from QRR_RAUM where RKV_ID = @rkvid"

@@ -30,6 +30,8 @@ Public Class KostenstelleMgmt
 
     Sub New()
         MyBase.New("kostenstellen")
+        AddHandler ObjectKeyProvider.PlanClosed, AddressOf CloseAllReportWindows
+        AddHandler ObjectKeyProvider.SelectionChanged, AddressOf UpdateReportWindows
     End Sub
 
     Public Overrides Sub OnShowModuleDialog(sender As Object, e As RkvDesktopBridge.ModuleDialogEventArgs)

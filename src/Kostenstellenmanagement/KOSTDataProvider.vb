@@ -1,9 +1,9 @@
-Imports ISH
-Imports ISH.XMLStructure
-Imports ISH.PlugInLib
-Imports ISH.XMLStructure.XMLDocument
-Imports ISH.BLL
-Imports ISH.BLL.Common
+Imports TORTERIO
+Imports TORTERIO.XMLStructure
+Imports TORTERIO.PlugInLib
+Imports TORTERIO.XMLStructure.XMLDocument
+Imports TORTERIO.BLL
+Imports TORTERIO.BLL.Common
 Imports log4net
 Imports System.Collections.Generic
 Imports Microsoft.Reporting.WinForms
@@ -16,7 +16,7 @@ Namespace Kostenstellenmanagement
         Implements IElementsDataProvider
 
         Private m_PManager As PlugInManager
-        Private m_ds As ISH.XMLStructure.ISHDataSource
+        Private m_ds As TORTERIO.XMLStructure.TORTERIODataSource
         Private m_Log As ILog = LogManager.GetLogger("Kostmgmt DProvider")
         Private Const KostPrec = 2
         Private Const AreaPrec = 2
@@ -26,7 +26,7 @@ Namespace Kostenstellenmanagement
         Public Sub New()
         End Sub
 
-        Friend Sub New(ByVal PManager As PlugInManager, ByVal ds As ISHDataSource)
+        Friend Sub New(ByVal PManager As PlugInManager, ByVal ds As TORTERIODataSource)
             m_PManager = PManager
             m_ds = ds
             m_Log.Debug("Kostmgmt Dataprovider initialisiert.")
@@ -91,7 +91,7 @@ Namespace Kostenstellenmanagement
 
                         Dim sqlGetKostOfVersAndOgroup As String = GetSqlPublishAllKostNew()
                         sqlGetKostOfVersAndOgroup = sqlGetKostOfVersAndOgroup.Replace("@gesid", GesId)
-                        sqlGetKostOfVersAndOgroup = sqlGetKostOfVersAndOgroup.Replace("@ogroup", LROOESecurityProvider.CurrentUser.Organisation)
+                        sqlGetKostOfVersAndOgroup = sqlGetKostOfVersAndOgroup.Replace("@ogroup", DRARALIOSecurityProvider.CurrentUser.Organisation)
                         sqlGetKostOfVersAndOgroup = sqlGetKostOfVersAndOgroup.Replace("@kversid", VersionID)
                         KostWev = m_ds.RunQuery(sqlGetKostOfVersAndOgroup)
                         FMKostenLayer.BereicheZusammenfassen(KostWev)
@@ -110,7 +110,7 @@ Namespace Kostenstellenmanagement
             End Try
         End Sub
 
-        Public Function PublishAll(ByVal Doc As ISH.XMLStructure.XMLDocument.XMLDoc) As Integer Implements XMLStructure.IElementsDataProvider.PublishAll
+        Public Function PublishAll(ByVal Doc As TORTERIO.XMLStructure.XMLDocument.XMLDoc) As Integer Implements XMLStructure.IElementsDataProvider.PublishAll
 
             Try
 
@@ -123,7 +123,7 @@ Namespace Kostenstellenmanagement
 
                         Dim KostVers As DataTable = FMVersionLayer.GetVersionBestandByBerIdAndRKVId(m_ds, 4, GesId.Substring(0, 6))
 
-                        Dim KostDBSP As LROOESecurityPolicy = LROOESecurityProvider.GetInheritedSecPolicyProjectDependend("Kostenstellen_Bestand", GesId)
+                        Dim KostDBSP As DRARALIOSecurityPolicy = DRARALIOSecurityProvider.GetInheritedSecPolicyProjectDependend("Kostenstellen_Bestand", GesId)
                         m_Log.DebugFormat("Eigenschaften werden exportiert von: {0}, SecPolicy - Read: {1}, Write: {2}, Level: {3}", GesId, KostDBSP.AllowRead, KostDBSP.AllowWrite, KostDBSP.GroupLevel)
                         For Each dr As DataRow In KostVers.Rows
                             PublishAllInternal(CInt(dr.Item("ID")), KostDBSP.AllowRead, False, "'" & GesId.Replace("'", "''") & "'")

@@ -1,0 +1,223 @@
+' Stand-ins for the host framework's user-interface helpers: error messages, the data grid and its
+' filter box, grid columns, the pick-list dialog and the theme colour.
+Imports log4net
+Imports TORTERIO.XMLStructure
+
+Namespace TORTERIO
+
+    Public Class LogHandler
+        ''' <summary>Logs the error with log4net and shows the message.</summary>
+        Public Shared Sub ShowError(ByVal source As Type, ByVal text As String, ByVal ex As Exception)
+            LogManager.GetLogger(source).Error(text, ex)
+            MsgBox(text, MsgBoxStyle.Critical, "Fehler")
+        End Sub
+    End Class
+
+    Public Class TORTERIO_DataGridView
+        Inherits DataGridView
+
+        Public Sub Fill(ByVal dt As DataTable)
+            DataSource = dt
+        End Sub
+    End Class
+
+    ''' <summary>A text box that filters the rows of its grid's table to those holding the typed text.</summary>
+    Public Class DataGridFilterBox
+        Inherits UserControl
+
+        Private WithEvents m_Text As New TextBox With {.Dock = DockStyle.Fill}
+        Private WithEvents m_Timer As New Timer With {.Interval = 250}
+
+        Public Property Datagrid As DataGridView
+        Public Property ExcludeColumns As String() = {}
+        Public Property FilterLabel As Label
+        Public Property FilterPrefix As String
+        Public Property FilterPrefixOr As Boolean
+        Public Property ManualFilter As String
+        Public Property ManualFilterOr As Boolean
+        Public Property SetFiltertext As String
+
+        Public Sub New()
+            Controls.Add(m_Text)
+        End Sub
+
+        Public Property FilterDelay As Integer
+            Get
+                Return m_Timer.Interval
+            End Get
+            Set(value As Integer)
+                m_Timer.Interval = Math.Max(1, value)
+            End Set
+        End Property
+
+        Public Overrides Property Text As String
+            Get
+                Return m_Text.Text
+            End Get
+            Set(value As String)
+                m_Text.Text = value
+            End Set
+        End Property
+
+        Private Sub m_Text_TextChanged(sender As Object, e As EventArgs) Handles m_Text.TextChanged
+            m_Timer.Stop()
+            m_Timer.Start()
+        End Sub
+
+        Private Sub m_Timer_Tick(sender As Object, e As EventArgs) Handles m_Timer.Tick
+            m_Timer.Stop()
+            ApplyFilter()
+        End Sub
+
+        Public Sub ApplyFilter()
+            Dim dt = TryCast(Datagrid?.DataSource, DataTable)
+            If dt Is Nothing Then Return
+            Dim search = m_Text.Text.Replace("'", "''").Replace("[", "[[]").Replace("*", "[*]").Replace("%", "[%]")
+            Dim terms = From c As DataColumn In dt.Columns
+                        Where Not ExcludeColumns.Contains(c.ColumnName)
+                        Select "Convert([" & c.ColumnName.Replace("]", "\]") & "], 'System.String') LIKE '%" & search & "%'"
+            dt.DefaultView.RowFilter = If(search = "", "", String.Join(" OR ", terms))
+            If FilterLabel IsNot Nothing Then FilterLabel.Text = "Anzahl: " & dt.DefaultView.Count
+        End Sub
+    End Class
+
+End Namespace
+
+Namespace TORTERIO.TORTERIO_Theming
+
+    Public Class Theme
+        Public Property AccentColor As Color = Color.SteelBlue
+    End Class
+
+    Public Class Theming
+        Public Shared Property CurrentTheme As New Theme
+    End Class
+
+End Namespace
+
+Namespace TORTERIO.RKVView.CommonUIControls.Tools
+
+    ''' <summary>The host's grid services (layout, export) are not rebuilt: the grid is only recorded.</summary>
+    Public Class DataGridViewServiceProvider
+        Public Shared ReadOnly Property Registered As New List(Of DataGridView)
+
+        Public Shared Sub Register(ByVal dg As DataGridView)
+            Registered.Add(dg)
+        End Sub
+    End Class
+
+End Namespace
+
+Namespace TORTERIO.BLL
+
+    Public NotInheritable Class FMCommon
+
+        Private Sub New()
+        End Sub
+
+        Private Shared Function AddColumn(ByVal dg As DataGridView, ByVal col As DataGridViewColumn, ByVal name As String, ByVal header As String, ByVal dataProperty As String, ByVal width As Integer, ByVal autoSize As DataGridViewAutoSizeColumnsMode, ByVal [readOnly] As Boolean, ByVal visible As Boolean) As DataGridViewColumn
+            col.Name = name
+            col.HeaderText = header
+            col.DataPropertyName = dataProperty
+            col.Width = width
+            col.AutoSizeMode = CType(autoSize, DataGridViewAutoSizeColumnMode)
+            col.ReadOnly = [readOnly]
+            col.Visible = visible
+            dg.Columns.Add(col)
+            Return col
+        End Function
+
+        Public Shared Sub AddTextboxColumnToDG(ByVal dg As DataGridView, ByVal name As String, ByVal header As String, ByVal dataProperty As String, ByVal maxInputLength As Integer, ByVal width As Integer, ByVal autoSize As DataGridViewAutoSizeColumnsMode, ByVal [readOnly] As Boolean, ByVal visible As Boolean, ByVal format As String, ByVal alignment As DataGridViewContentAlignment, ByVal style As DataGridViewCellStyle)
+            Dim col = AddColumn(dg, New DataGridViewTextBoxColumn With {.MaxInputLength = maxInputLength}, name, header, dataProperty, width, autoSize, [readOnly], visible)
+            If style IsNot Nothing Then col.DefaultCellStyle = style
+            col.DefaultCellStyle.Format = format
+            col.DefaultCellStyle.Alignment = alignment
+        End Sub
+
+        Public Shared Sub AddDatumColumnToDG(ByVal dg As DataGridView, ByVal name As String, ByVal header As String, ByVal dataProperty As String, ByVal width As Integer, ByVal autoSize As DataGridViewAutoSizeColumnsMode, ByVal [readOnly] As Boolean, ByVal visible As Boolean, ByVal format As String, ByVal alignment As DataGridViewContentAlignment)
+            Dim col = AddColumn(dg, New DataGridViewTextBoxColumn, name, header, dataProperty, width, autoSize, [readOnly], visible)
+            col.DefaultCellStyle.Format = If(format = "", "d", format)
+            col.DefaultCellStyle.Alignment = alignment
+        End Sub
+
+        Public Shared Sub AddImageColumnToDG(ByVal dg As DataGridView, ByVal name As String, ByVal image As Image, ByVal width As Integer, ByVal toolTip As String)
+            Dim col = AddColumn(dg, New DataGridViewImageColumn With {.Image = image}, name, "", "", width, DataGridViewAutoSizeColumnsMode.None, True, True)
+            col.ToolTipText = toolTip
+        End Sub
+
+        Public Shared Sub AddDeleteColumnToDG(ByVal dg As DataGridView)
+            AddImageColumnToDG(dg, "colDelete", New Bitmap(16, 16), 25, "Löschen")
+        End Sub
+
+        Public Shared Sub AddCheckboxColumnToDG(ByVal dg As DataGridView, ByVal name As String, ByVal header As String, ByVal dataProperty As String, ByVal width As Integer, ByVal autoSize As DataGridViewAutoSizeColumnsMode, ByVal [readOnly] As Boolean, ByVal visible As Boolean, ByVal threeState As Boolean)
+            AddColumn(dg, New DataGridViewCheckBoxColumn With {.ThreeState = threeState}, name, header, dataProperty, width, autoSize, [readOnly], visible)
+        End Sub
+
+        ''' <summary>Selects and shows the first row with a cell holding the text (in the named column, or any).</summary>
+        Public Shared Sub SucheZeileUndMarkiere(ByVal dg As DataGridView, ByVal text As String, ByVal columnName As String)
+            For Each row As DataGridViewRow In dg.Rows
+                For Each cell As DataGridViewCell In row.Cells
+                    If cell.Visible AndAlso (columnName = "" OrElse cell.OwningColumn.Name = columnName) AndAlso Convert.ToString(cell.Value).Contains(text) Then
+                        dg.ClearSelection()
+                        dg.CurrentCell = cell
+                        row.Selected = True
+                        dg.FirstDisplayedScrollingRowIndex = row.Index
+                        Return
+                    End If
+                Next
+            Next
+        End Sub
+    End Class
+
+    ''' <summary>The columns of a pick list (FAuswahl).</summary>
+    Public Class dtSpalten
+        Inherits DataTable
+
+        Public Sub New()
+            Columns.Add("Name")
+            Columns.Add("Header")
+            Columns.Add("DataPropertyName")
+            Columns.Add("Width", GetType(Integer))
+            Columns.Add("AutoSizeMode", GetType(DataGridViewAutoSizeColumnMode))
+        End Sub
+
+        Public Sub AddNeueSpalte(ByVal name As String, ByVal header As String, ByVal dataProperty As String, ByVal width As Integer, ByVal autoSize As DataGridViewAutoSizeColumnMode)
+            Rows.Add(name, header, dataProperty, width, autoSize)
+        End Sub
+    End Class
+
+    ''' <summary>A modal pick list over the rows of an SQL query; AuswahlString is the picked row's value in the named column.</summary>
+    Public Class FAuswahl
+        Inherits Form
+
+        Public ReadOnly Grid As New DataGridView With {.Name = "dgAuswahl", .Dock = DockStyle.Fill, .AutoGenerateColumns = False, .ReadOnly = True,
+                                                       .SelectionMode = DataGridViewSelectionMode.FullRowSelect, .MultiSelect = False, .AllowUserToAddRows = False}
+        Private ReadOnly m_Column As String
+
+        Public Property AuswahlString As String
+
+        Public Sub New(ByVal ds As TORTERIODataSource, ByVal name As String, ByVal image As Bitmap, ByVal title As String, ByVal sql As String, ByVal spalten As dtSpalten, ByVal column As String)
+            Me.Name = name
+            Text = title
+            Icon = Icon.FromHandle(image.GetHicon)
+            StartPosition = FormStartPosition.CenterParent
+            m_Column = column
+            For Each s As DataRow In spalten.Rows
+                Grid.Columns.Add(New DataGridViewTextBoxColumn With {.Name = s("Name"), .HeaderText = s("Header"), .DataPropertyName = s("DataPropertyName"), .Width = s("Width"), .AutoSizeMode = s("AutoSizeMode")})
+            Next
+            Dim ok As New Button With {.Name = "cmdOK", .Text = "OK", .Dock = DockStyle.Bottom}
+            AddHandler ok.Click, Sub() Pick()
+            AddHandler Grid.CellDoubleClick, Sub() Pick()
+            Controls.Add(Grid)
+            Controls.Add(ok)
+            Grid.DataSource = ds.RunQuery(sql)
+        End Sub
+
+        Public Sub Pick()
+            If Grid.CurrentRow Is Nothing Then Return
+            AuswahlString = Convert.ToString(DirectCast(Grid.CurrentRow.DataBoundItem, DataRowView)(m_Column))
+            DialogResult = DialogResult.OK
+        End Sub
+    End Class
+
+End Namespace
