@@ -142,6 +142,7 @@ Namespace TORTERIO.BLL
 
         Public Shared Sub AddImageColumnToDG(ByVal dg As DataGridView, ByVal name As String, ByVal image As Image, ByVal width As Integer, ByVal toolTip As String)
             Dim col = AddColumn(dg, New DataGridViewImageColumn With {.Image = image}, name, "", "", width, DataGridViewAutoSizeColumnsMode.None, True, True)
+            col.DefaultCellStyle.NullValue = image
             col.ToolTipText = toolTip
         End Sub
 

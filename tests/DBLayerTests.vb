@@ -1,46 +1,29 @@
 Imports GarlaRen
-Imports TORTERIO.BLL
 
 ''' <summary>Job 25: DBLayer's Shared functions on a database made from the schema.</summary>
 Public Class DBLayerTests
-    Implements IDisposable
-
-    Private ReadOnly ds As TORTERIO.XMLStructure.TORTERIODataSource = NewDataSource()
-    Private ReadOnly p As New Prompts
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        p.Dispose()
-    End Sub
-
-    Public Sub New()
-        DRARALIOSecurityProvider.CurrentUser = New TORTERIO.BLL.DRARALIO.DRARALIOUser With {.ID = 7, .Name = "tester"}
-        AddKosten(ds, "00100", "Verwaltung", #1/1/2020#, #12/31/2040#)
-        AddKosten(ds, "00200", "Alt", #1/1/2010#, #12/31/2015#)
-        Exec(ds, "insert into T_LIEGENSCHAFT values ('000100','A'),('000200','B'),('000300','C')")
-        Exec(ds, "insert into T_KOSTEN_LIEGENSCHAFT (KOSTENID, RKVID) values ('00100','000100'),('00100','000200')")
-    End Sub
+    Inherits DataTest
 
     <Fact>
     Public Sub CostCentreListJoinsItsWirtschaftskoerper()
         Dim dt = DBLayer.GetAlleKostenstellen(ds)
-        Assert.Equal({"00100", "00200"}, dt.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("ID"))))
-        Assert.Equal("A,B,", dt.Rows(0)("wirtschaftskoerper"))
+        Assert.Equal({"00100", "00200", "00400", "12345678"}, dt.Rows.Cast(Of DataRow).Select(Function(r) CStr(r("ID"))))
+        Assert.Equal("Rathaus,Schule,", dt.Rows(0)("wirtschaftskoerper"))
         Assert.True(IsDBNull(dt.Rows(1)("wirtschaftskoerper")))
     End Sub
 
     <Fact>
     Public Sub ValidUntilAndByDateFilters()
-        Assert.Equal("00100", DBLayer.GetAlleKostenstellen(ds, #1/1/2020#).Rows.Cast(Of DataRow).Single()("ID"))
-        Assert.Equal(2, DBLayer.GetAlleKostenstellen(ds, #1/1/2015#).Rows.Count)
+        Assert.Equal(3, DBLayer.GetAlleKostenstellen(ds, #1/1/2020#).Rows.Count)
+        Assert.Equal(4, DBLayer.GetAlleKostenstellen(ds, #12/31/2015#).Rows.Count)
         ' Only what is valid over the whole range: from on or before ab, until on or after bis.
-        Assert.Equal("00100", DBLayer.GetAlleKostenstellenByDatum(ds, #6/1/2020#, #6/1/2040#).Rows.Cast(Of DataRow).Single()("ID"))
-        Assert.Equal(0, DBLayer.GetAlleKostenstellenByDatum(ds, #6/1/2019#, #6/1/2040#).Rows.Count)
+        Assert.Equal({"00100", "00200", "12345678"}, DBLayer.GetAlleKostenstellenByDatum(ds, #6/1/2020#, #6/1/2040#).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("ID"))))
+        Assert.Equal("12345678", DBLayer.GetAlleKostenstellenByDatum(ds, #6/1/2019#, #6/1/2040#).Rows.Cast(Of DataRow).Single()("ID"))
     End Sub
 
     <Fact>
     Public Sub InsertUpdateInsertsRefusesDuplicateAndUpdates()
-        Dim dt = DBLayer.GetAlleKostenstellen(ds)
-        Dim dr = dt.NewRow
+        Dim dr = DBLayer.GetAlleKostenstellen(ds).NewRow
         dr("ID") = "00300" : dr("name") = "Neu" : dr("gültigAb") = #1/1/2026# : dr("gültigBis") = #12/31/2046#
         Assert.True(DBLayer.InsertUpdateKostenstelle(ds, dr, True, False, 5))
         Assert.False(DBLayer.InsertUpdateKostenstelle(ds, dr, True, False, 5))
@@ -56,7 +39,7 @@ Public Class DBLayerTests
     Public Sub RetireDeleteAllAndInsertByID()
         Assert.True(DBLayer.DeleteKostenstelleByID(ds, "00100"))
         Assert.Equal(Today, CDate(Scalar(ds, "select gültigBis from T_KOSTEN where ID = '00100'")).Date)
-        Assert.Equal(0, DBLayer.GetAlleKostenstellen(ds, Now.AddSeconds(1)).Rows.Count)
+        Assert.DoesNotContain("00100", DBLayer.GetAlleKostenstellen(ds, Now.AddSeconds(1)).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("ID"))))
         Assert.True(DBLayer.DeleteKostenstelleAlle(ds))
         Assert.Equal(0L, Scalar(ds, "select count(*) from T_KOSTEN"))
         Assert.True(DBLayer.InsertKostenstelleByID(ds, "4711"))
@@ -70,14 +53,14 @@ Public Class DBLayerTests
         Assert.Equal(3, lieg.Rows.Count)
         Assert.Equal({"000100", "000200"}, lieg.Select("anzeige = 1").Select(Function(r) CStr(r("LIEGID"))).OrderBy(Function(x) x))
         Dim kost = DBLayer.GetKostenstellenToLiegenschaft(ds, "000200")
-        Assert.Equal(2, kost.Rows.Count)
+        Assert.Equal(4, kost.Rows.Count)
         Assert.Equal("00100", kost.Select("anzeige = 1").Single()("id"))
 
         Assert.True(DBLayer.DeleteKostenstelleLiegenschaftszuweisung(ds, "00100"))
         Assert.Equal(0L, Scalar(ds, "select count(*) from T_KOSTEN_LIEGENSCHAFT"))
         Assert.True(DBLayer.InsertKostenstelleLiegenschaftszuweisung(ds, "00200", "000300", ""))
         Dim row = ds.RunQuery("select * from T_KOSTEN_LIEGENSCHAFT").Rows(0)
-        Assert.Equal(7L, row("CRUID"))
+        Assert.Equal(1L, row("CRUID"))
         Assert.True(IsDBNull(row("HID")))
         Assert.True(DBLayer.DeleteLiegenschaftKostenstellezuweisung(ds, "000300"))
         Assert.Equal(0L, Scalar(ds, "select count(*) from T_KOSTEN_LIEGENSCHAFT"))
@@ -92,11 +75,11 @@ Public Class DBLayerTests
 
     <Fact>
     Public Sub ImportInsertsTheRowAndRefusesADuplicate()
-        Dim dt = DBLayer.GetAlleKostenstellen(ds)
-        Dim dr = dt.NewRow
+        Dim dr = DBLayer.GetAlleKostenstellen(ds).NewRow
         dr("ID") = "00900" : dr("name") = "Import" : dr("gültigAb") = #1/1/2026# : dr("gültigBis") = #12/31/2026#
         Assert.True(DBLayer.InsertKostenstelleImport(ds, dr))
         Assert.Equal("Import", Scalar(ds, "select NAME from T_KOSTEN where ID = '00900'"))
         Assert.False(DBLayer.InsertKostenstelleImport(ds, dr))
+        Assert.Contains("Fehler beim Einfügen der Kostenstelle", p.AllText)
     End Sub
 End Class

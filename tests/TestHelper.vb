@@ -34,23 +34,34 @@ Public Module Db
 End Module
 
 ''' <summary>
-''' Answers modal message boxes from a timer, in order (default OK/Yes), keeping each message's
-''' text; runs an action on other modal dialogs once they show.
+''' Answers modal message boxes from a timer, in order (default Yes/OK), keeping each message's
+''' text; runs the queued actions on other modal dialogs (default: closes them).
 ''' </summary>
 Public Class Prompts
     Implements IDisposable
 
     Public ReadOnly Texts As New List(Of String)
+    ''' <summary>The types of the other modal dialogs that came up.</summary>
+    Public ReadOnly Dialogs As New List(Of String)
     Private ReadOnly m_Answers As New Queue(Of DialogResult)
     Private ReadOnly m_Dialogs As New Queue(Of Action(Of Form))
     Private ReadOnly m_Seen As New HashSet(Of Form)
     Private WithEvents m_Timer As New System.Windows.Forms.Timer With {.Interval = 30}
+
+    ''' <summary>What a dialog action threw; Check rethrows it.</summary>
+    Public Property Failure As Exception
 
     Public Sub New(ParamArray answers As DialogResult())
         For Each a In answers
             m_Answers.Enqueue(a)
         Next
         m_Timer.Start()
+    End Sub
+
+    Public Sub Answer(ParamArray answers As DialogResult())
+        For Each a In answers
+            m_Answers.Enqueue(a)
+        Next
     End Sub
 
     ''' <summary>The next modal dialog that is no message box gets this action.</summary>
@@ -64,14 +75,25 @@ Public Class Prompts
             Dim field = f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)
             If field IsNot Nothing Then
                 Texts.Add(CStr(field.GetValue(f)))
-                Console.WriteLine("MSGBOX: " & Texts.Last())
                 Dim answer = If(m_Answers.Count > 0, m_Answers.Dequeue(), DialogResult.Yes)
                 f.BeginInvoke(Sub() f.DialogResult = answer)
-            ElseIf m_Dialogs.Count > 0 Then
-                Dim action = m_Dialogs.Dequeue()
-                f.BeginInvoke(Sub() action(f))
+            Else
+                Dialogs.Add(f.GetType().Name)
+                Dim action = If(m_Dialogs.Count > 0, m_Dialogs.Dequeue(), Sub(x As Form) x.Close())
+                f.BeginInvoke(Sub()
+                                  Try
+                                      action(f)
+                                  Catch ex As Exception
+                                      Failure = ex
+                                      f.Close()
+                                  End Try
+                              End Sub)
             End If
         Next
+    End Sub
+
+    Public Sub Check()
+        If Failure IsNot Nothing Then Throw New Exception("In a dialog: " & Failure.ToString, Failure)
     End Sub
 
     Public ReadOnly Property AllText As String
@@ -110,3 +132,33 @@ Public Module FormTools
         End While
     End Sub
 End Module
+
+''' <summary>
+''' A database with a signed-in user (anna, ORG-A), four cost centres (00100 and 00200 current,
+''' 00400 expired, 12345678 current) and three Liegenschaften, 00100 assigned to Rathaus and Schule.
+''' </summary>
+Public MustInherit Class DataTest
+    Implements IDisposable
+
+    Protected ReadOnly ds As TORTERIODataSource = NewDataSource()
+    Protected ReadOnly p As New Prompts
+
+    Protected Sub New()
+        Exec(ds, "insert into IXUSER values (1, 'anna', 'ORG-A')")
+        TORTERIO.BLL.DRARALIOSecurityProvider.CurrentUser = New TORTERIO.BLL.DRARALIO.DRARALIOUser With {.ID = 1, .Name = "anna", .Organisation = "ORG-A"}
+        AddKosten(ds, "00100", "Verwaltung", #1/1/2020#, #12/31/2040#, "ORG-A", "U1")
+        AddKosten(ds, "00200", "Schulamt", #1/1/2020#, #12/31/2040#, "ORG-B", "U2")
+        AddKosten(ds, "00400", "Alt", #1/1/2010#, #12/31/2015#)
+        AddKosten(ds, "12345678", "Lang", #1/1/2010#, #12/31/2040#)
+        Exec(ds, "insert into T_LIEGENSCHAFT values ('000100', 'Rathaus'), ('000200', 'Schule'), ('000300', 'Bad')")
+        Exec(ds, "insert into T_KOSTEN_LIEGENSCHAFT (KOSTENID, RKVID) values ('00100', '000100'), ('00100', '000200')")
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        p.Dispose()
+        For Each f In Application.OpenForms.Cast(Of Form).ToList()
+            f.Dispose()
+        Next
+        ds.CloseConnection()
+    End Sub
+End Class
