@@ -2,6 +2,9 @@ Public Class FKostenstelleLiegenschaften
     Private m_ds As TORTERIO.XMLStructure.TORTERIODataSource
     Private m_dt As DataTable
     Private m_KostenID As String
+    ' The combo entry whose assignments the grid holds; Speichern writes to it, also while the
+    ' combo already shows the next entry.
+    Private m_GeladenID As Object
    Private m_ListRowIDX As New List(Of Integer)
 
     ''' <summary>
@@ -26,8 +29,8 @@ Public Class FKostenstelleLiegenschaften
     Private Sub FKostenstelleLiegenschaften_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             LoadStruktur()
-            LoadDaten()
             LoadCombo()
+            LoadDaten()
             ' cmdSave.Enabled doubles as the unsaved-changes flag, which both the close button and
             ' a switch of the combo entry read.
             Me.cmdSave.Enabled = False
@@ -85,7 +88,8 @@ Public Class FKostenstelleLiegenschaften
 
     Private Sub LoadDaten()
         Try
-            m_dt = DBLayer.GetLiegenschaftenToKostenstellen(m_ds, cmbKostenstellen.SelectedValue)
+            m_GeladenID = cmbKostenstellen.SelectedValue
+            m_dt = DBLayer.GetLiegenschaftenToKostenstellen(m_ds, m_GeladenID)
             Me.dgKosten.DataSource = m_dt
         Catch ex As Exception
             TORTERIO.LogHandler.ShowError(GetType(FKostenstelleLiegenschaften), "Fehler beim Laden der Daten(LoadDaten) " & ex.Message, ex)
@@ -106,7 +110,8 @@ Public Class FKostenstelleLiegenschaften
 
     Private Sub LoadDaten_Liegenschaft()
         Try
-            m_dt = DBLayer.GetKostenstellenToLiegenschaft(m_ds, cmbKostenstellen.SelectedValue)
+            m_GeladenID = cmbKostenstellen.SelectedValue
+            m_dt = DBLayer.GetKostenstellenToLiegenschaft(m_ds, m_GeladenID)
             Me.dgKosten.DataSource = m_dt
         Catch ex As Exception
             TORTERIO.LogHandler.ShowError(GetType(FKostenstelleLiegenschaften), "Fehler beim Laden der Daten(LoadDaten_Kostenstellen)" & vbCrLf & ex.Message, ex)
@@ -137,23 +142,23 @@ Public Class FKostenstelleLiegenschaften
                 ' All assignments of the selected entry are deleted first, and then only the
                 ' ticked rows are inserted again. Unticked rows therefore drop out of the stored
                 ' assignment.
-                DBLayer.DeleteKostenstelleLiegenschaftszuweisung(m_ds, cmbKostenstellen.SelectedValue)
+                DBLayer.DeleteKostenstelleLiegenschaftszuweisung(m_ds, m_GeladenID)
                 For Each row As DataGridViewRow In Me.dgKosten.Rows
                     If Not IsDBNull(row.Cells("colCHK").Value) Then
                         If row.Cells("colCHK").Value = 1 Then
-                            DBLayer.InsertKostenstelleLiegenschaftszuweisung(m_ds, cmbKostenstellen.SelectedValue, row.Cells("colLiegID").Value, "")
+                            DBLayer.InsertKostenstelleLiegenschaftszuweisung(m_ds, m_GeladenID, row.Cells("colLiegID").Value, "")
                             saved = True
                         End If
                     End If
                 Next
             ElseIf radKostenstelle.Checked = False Then
-                DBLayer.DeleteLiegenschaftKostenstellezuweisung(m_ds, cmbKostenstellen.SelectedValue)
+                DBLayer.DeleteLiegenschaftKostenstellezuweisung(m_ds, m_GeladenID)
                 For Each row As DataGridViewRow In Me.dgKosten.Rows
                     If Not IsDBNull(row.Cells("colCHK").Value) Then
                         If row.Cells("colCHK").Value = 1 Then
                             ' The cost centre is still passed first and the property second, as in
                             ' the other branch. Only the source of each value is swapped.
-                            DBLayer.InsertKostenstelleLiegenschaftszuweisung(m_ds, row.Cells("colKostenID").Value, cmbKostenstellen.SelectedValue, "")
+                            DBLayer.InsertKostenstelleLiegenschaftszuweisung(m_ds, row.Cells("colKostenID").Value, m_GeladenID, "")
                             saved = True
                         End If
                     End If

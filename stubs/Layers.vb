@@ -6,11 +6,11 @@ Namespace TORTERIO.BLL
 
     Public Class FMKostenLayer
 
-        ''' <summary>The cost centres (all, or those valid today) with ID and bezLang ("ID Name").</summary>
-        Public Shared Function GetAlleKostenstellen(ByVal ds As TORTERIODataSource, ByVal mitAbgelaufenen As Boolean) As DataTable
+        ''' <summary>The cost centres (all, or only those valid today) with ID and bezLang ("ID Name").</summary>
+        Public Shared Function GetAlleKostenstellen(ByVal ds As TORTERIODataSource, ByVal nurGueltige As Boolean) As DataTable
             Dim sql = "select ID, NAME from T_KOSTEN"
             Dim params As New List(Of Data.Common.DbParameter)
-            If Not mitAbgelaufenen Then
+            If nurGueltige Then
                 sql &= " where gültigBis >= @heute"
                 params.Add(ds.GetNewParameter("@heute", Now))
             End If
