@@ -586,8 +586,8 @@ Public Class FImportExport
             Else
                 lblDuplikate.Visible = hasDuplicates
                 ToolTip1.SetToolTip(lblDuplikate, "Problemhafte IDs: " & String.Join(", ", duplicateIds))
-                ' Any repeated ID in the checked table blocks the import button.
-                cmdImport.Enabled = Not hasDuplicates
+                ' Any repeated ID in the checked table blocks the import button; it never enables it.
+                If hasDuplicates Then cmdImport.Enabled = False
                 Return kostenstellenImportDict
             End If
         End If
@@ -615,8 +615,8 @@ Public Class FImportExport
             Case Else
                 chkPadKostenstelle.Checked = False
         End Select
-        ' This runs on the grid's current table, not on the file. Its setting of cmdImport.Enabled
-        ' replaces the one the report just made. With no grid table it does nothing.
+        ' This runs on the grid's current table, not on the file. It can only turn off the
+        ' cmdImport that the report enabled. With no grid table it does nothing.
         CheckImportForDuplicates(dgKosten.DataSource)
     End Sub
 

@@ -19,6 +19,35 @@ Namespace TORTERIO
         Public Sub Fill(ByVal dt As DataTable)
             DataSource = dt
         End Sub
+
+        Protected Overrides Function CreateColumnsInstance() As DataGridViewColumnCollection
+            Return New ColumnCollection(Me)
+        End Function
+
+        Public Shadows ReadOnly Property Columns As ColumnCollection
+            Get
+                Return DirectCast(MyBase.Columns, ColumnCollection)
+            End Get
+        End Property
+
+        ''' <summary>Finds columns by name ignoring case, as the .NET Framework's grid does (Mono's does not).</summary>
+        Public Class ColumnCollection
+            Inherits DataGridViewColumnCollection
+
+            Public Sub New(ByVal dg As DataGridView)
+                MyBase.New(dg)
+            End Sub
+
+            Default Public Overloads ReadOnly Property Item(ByVal name As String) As DataGridViewColumn
+                Get
+                    Return Cast(Of DataGridViewColumn).FirstOrDefault(Function(c) String.Equals(c.Name, name, StringComparison.OrdinalIgnoreCase))
+                End Get
+            End Property
+
+            Public Overloads Function Contains(ByVal name As String) As Boolean
+                Return Item(name) IsNot Nothing
+            End Function
+        End Class
     End Class
 
     ''' <summary>A text box that filters the rows of its grid's table to those holding the typed text.</summary>

@@ -123,6 +123,19 @@ Public Module FormTools
         m.Invoke(dg, {New DataGridViewCellEventArgs(dg.Columns(column).Index, row)})
     End Sub
 
+    ''' <summary>Answers an open-file dialog as a user does: types the path and presses Open.</summary>
+    Public Sub ChooseFile(d As Form, fileName As String)
+        d.Controls.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = fileName
+        d.Controls.OfType(Of Button).First(Function(b) b.Text = "Open").PerformClick()
+    End Sub
+
+    ''' <summary>Answers a folder dialog with that folder.</summary>
+    Public Sub ChooseFolder(d As Form, folder As String)
+        Dim owner = DirectCast(d.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(d), FolderBrowserDialog)
+        owner.SelectedPath = folder
+        d.DialogResult = DialogResult.OK
+    End Sub
+
     ''' <summary>Lets queued window messages run.</summary>
     Public Sub Pump(Optional ms As Integer = 100)
         Dim until = Now.AddMilliseconds(ms)
