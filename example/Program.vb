@@ -18,7 +18,7 @@ Public Module Program
         Thread.CurrentThread.CurrentUICulture = New CultureInfo("de-DE")
         Application.EnableVisualStyles()
         Dim host As New FHost(If(args.Length > 0, args(0), "garlaren.db"), If(args.Length > 1, args(1), Nothing))
-        If args.Length > 2 Then host.OpenPlan(args(2))
+        If args.Length > 2 Then AddHandler host.Shown, Sub() host.OpenPlan(args(2))
         Application.Run(host)
     End Sub
 

@@ -284,7 +284,7 @@ Public Class FKostenstelleLiegenschaften
          ' order, not their index.
          If ModifierKeys = Keys.Shift Or ModifierKeys = Keys.Control Then
             For Each Row As DataGridViewRow In Me.dgKosten.SelectedRows
-               Row.Cells(0).Value = Not Row.Cells(0).Value
+               Row.Cells(0).Value = Not CBool(Row.Cells(0).Value)
             Next
          End If
       Catch ex As Exception

@@ -171,7 +171,6 @@ Namespace TORTERIO.BLL
 
         Public Shared Sub AddImageColumnToDG(ByVal dg As DataGridView, ByVal name As String, ByVal image As Image, ByVal width As Integer, ByVal toolTip As String)
             Dim col = AddColumn(dg, New DataGridViewImageColumn With {.Image = image}, name, "", "", width, DataGridViewAutoSizeColumnsMode.None, True, True)
-            col.DefaultCellStyle.NullValue = image
             col.ToolTipText = toolTip
         End Sub
 
@@ -180,8 +179,41 @@ Namespace TORTERIO.BLL
         End Sub
 
         Public Shared Sub AddCheckboxColumnToDG(ByVal dg As DataGridView, ByVal name As String, ByVal header As String, ByVal dataProperty As String, ByVal width As Integer, ByVal autoSize As DataGridViewAutoSizeColumnsMode, ByVal [readOnly] As Boolean, ByVal visible As Boolean, ByVal threeState As Boolean)
-            AddColumn(dg, New DataGridViewCheckBoxColumn With {.ThreeState = threeState}, name, header, dataProperty, width, autoSize, [readOnly], visible)
+            AddColumn(dg, New DataGridViewCheckBoxColumn With {.ThreeState = threeState, .CellTemplate = New NumberCheckBoxCell}, name, header, dataProperty, width, autoSize, [readOnly], visible)
         End Sub
+
+        ''' <summary>
+        ''' A check box bound to a number: non-zero shows as a tick and a click flips it, as on the
+        ''' .NET Framework's grid (Mono's paints and toggles Boolean values only).
+        ''' </summary>
+        Private Class NumberCheckBoxCell
+            Inherits DataGridViewCheckBoxCell
+
+            Private ReadOnly Property IsNumber As Boolean
+                Get
+                    Return Not TypeOf Value Is Boolean AndAlso IsNumeric(Value)
+                End Get
+            End Property
+
+            Protected Overrides Sub Paint(ByVal graphics As Graphics, ByVal clipBounds As Rectangle, ByVal cellBounds As Rectangle, ByVal rowIndex As Integer, ByVal elementState As DataGridViewElementStates, ByVal value As Object, ByVal formattedValue As Object, ByVal errorText As String, ByVal cellStyle As DataGridViewCellStyle, ByVal advancedBorderStyle As DataGridViewAdvancedBorderStyle, ByVal paintParts As DataGridViewPaintParts)
+                If Not IsNumber Then
+                    MyBase.Paint(graphics, clipBounds, cellBounds, rowIndex, elementState, value, formattedValue, errorText, cellStyle, advancedBorderStyle, paintParts)
+                    Return
+                End If
+                MyBase.Paint(graphics, clipBounds, cellBounds, rowIndex, elementState, value, formattedValue, errorText, cellStyle, advancedBorderStyle, paintParts And Not DataGridViewPaintParts.ContentForeground)
+                Dim state = If(CDec(Me.Value) <> 0, VisualStyles.CheckBoxState.CheckedNormal, VisualStyles.CheckBoxState.UncheckedNormal)
+                CheckBoxRenderer.DrawCheckBox(graphics, New Point(cellBounds.X + (cellBounds.Width - 13) \ 2, cellBounds.Y + (cellBounds.Height - 13) \ 2), state)
+            End Sub
+
+            Protected Overrides Sub OnContentClick(ByVal e As DataGridViewCellEventArgs)
+                If Not IsNumber OrElse [ReadOnly] Then
+                    MyBase.OnContentClick(e)
+                Else
+                    Value = CDec(Value) = 0
+                    DataGridView.InvalidateCell(Me)
+                End If
+            End Sub
+        End Class
 
         ''' <summary>Selects and shows the first row with a cell holding the text (in the named column, or any).</summary>
         Public Shared Sub SucheZeileUndMarkiere(ByVal dg As DataGridView, ByVal text As String, ByVal columnName As String)
