@@ -65,7 +65,7 @@ Public Class FHost
     ''' <summary>Signs in the IXUSER user of that name, else the first one, else a user with ID 0.</summary>
     Private Sub SignIn(ByVal userName As String)
         Dim users = m_ds.RunQuery("select ID, NAME, ORGANISATION from IXUSER order by ID")
-        Dim user = users.Rows.Cast(Of DataRow).FirstOrDefault(Function(r) userName Is Nothing OrElse CStr(r("NAME")) = userName)
+        Dim user = If(users.Rows.Cast(Of DataRow).FirstOrDefault(Function(r) CStr(r("NAME")) = userName), users.Rows.Cast(Of DataRow).FirstOrDefault())
         DRARALIOSecurityProvider.CurrentUser = If(user Is Nothing,
             New DRARALIO.DRARALIOUser With {.ID = 0, .Name = If(userName, "Benutzer")},
             New DRARALIO.DRARALIOUser With {.ID = CInt(user("ID")), .Name = CStr(user("NAME")), .Organisation = user("ORGANISATION").ToString})
