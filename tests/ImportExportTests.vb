@@ -33,10 +33,6 @@ Public Class ImportExportTests
         Return f
     End Function
 
-    Private Shared Function Grid(f As Form) As DataGridView
-        Return Find(Of DataGridView)(f, "dgKosten")
-    End Function
-
     Private Shared Function Shown(f As Form, Optional column As String = "colID") As String()
         Return Grid(f).Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(column).Value)).ToArray()
     End Function

@@ -10,10 +10,6 @@ Public Class KostenEditTests
         Return f
     End Function
 
-    Private Shared Function Grid(f As Form) As DataGridView
-        Return Find(Of DataGridView)(f, "dgKosten")
-    End Function
-
     Private Shared Function Ids(f As Form) As String()
         Return Grid(f).Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("colKostenID").Value)).ToArray()
     End Function

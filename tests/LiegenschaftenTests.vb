@@ -10,10 +10,6 @@ Public Class LiegenschaftenTests
         Return f
     End Function
 
-    Private Shared Function Grid(f As Form) As DataGridView
-        Return Find(Of DataGridView)(f, "dgKosten")
-    End Function
-
     ''' <summary>The ids of the ticked rows, from the given id column.</summary>
     Private Shared Function Ticked(f As Form, idColumn As String) As String()
         Return Grid(f).Rows.Cast(Of DataGridViewRow).Where(Function(r) CBool(r.Cells("colCHK").Value)).Select(Function(r) CStr(r.Cells(idColumn).Value)).OrderBy(Function(x) x).ToArray()

@@ -113,6 +113,11 @@ Public Module FormTools
         Return DirectCast(parent.Controls.Find(name, True).Single(), T)
     End Function
 
+    ''' <summary>The plug-in forms' grid.</summary>
+    Public Function Grid(f As Form) As DataGridView
+        Return Find(Of DataGridView)(f, "dgKosten")
+    End Function
+
     Public Sub Click(parent As Control, name As String)
         Find(Of Button)(parent, name).PerformClick()
     End Sub
