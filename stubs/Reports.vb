@@ -25,12 +25,10 @@ Namespace TORTERIO.BLL.Reporting
 
     Public Enum ReportWindowStyle
         None
-        Docked
     End Enum
 
     Public Enum EnumReportAusgabe
         SamePage
-        NewPage
     End Enum
 
     Public Class UpdateReportDataSetEventArgs
