@@ -263,10 +263,8 @@ Namespace WebPlugInLib
         Inherits UserControl
 
         Protected m_ds As TORTERIODataSource
-        Public ReadOnly Property ModuleName As String
 
         Protected Sub New(ByVal name As String)
-            ModuleName = name
         End Sub
 
         Public Property DataSource As TORTERIODataSource

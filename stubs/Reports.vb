@@ -187,13 +187,10 @@ End Namespace
 Namespace TORTERIO.BLL.Report.Excel
 
     Public Class ExcelReportConfig
-        Public Property ReportName As String
-        Public Property TemplatePath As String
         Public Property OutPutPath As String
 
+        ''' <summary>The template is not filled (no Excel package): the output is written anew.</summary>
         Public Sub New(ByVal reportName As String, ByVal templatePath As String)
-            Me.ReportName = reportName
-            Me.TemplatePath = templatePath
             OutPutPath = Path.Combine(Path.GetTempPath(), reportName & ".xml")
         End Sub
     End Class
