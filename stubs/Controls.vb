@@ -24,6 +24,15 @@ Namespace TORTERIO
             Return New ColumnCollection(Me)
         End Function
 
+        ''' <summary>
+        ''' An image cell shows the Bitmap of an Icon that CellFormatting set, as the .NET Framework's
+        ''' grid does (Mono's throws while painting).
+        ''' </summary>
+        Protected Overrides Sub OnCellFormatting(ByVal e As DataGridViewCellFormattingEventArgs)
+            MyBase.OnCellFormatting(e)
+            If TypeOf e.Value Is Icon AndAlso e.DesiredType Is GetType(Image) Then e.Value = DirectCast(e.Value, Icon).ToBitmap()
+        End Sub
+
         Public Shadows ReadOnly Property Columns As ColumnCollection
             Get
                 Return DirectCast(MyBase.Columns, ColumnCollection)
@@ -57,7 +66,9 @@ Namespace TORTERIO
         Private WithEvents m_Text As New TextBox With {.Dock = DockStyle.Fill}
         Private WithEvents m_Timer As New Timer With {.Interval = 250}
 
-        Public Property Datagrid As DataGridView
+        ''' <summary>The filtered grid; FilterLabel shows the count of its table's rows whenever they change.</summary>
+        Public WithEvents Datagrid As DataGridView
+        Private WithEvents m_View As DataView
         Public Property ExcludeColumns As String() = {}
         Public Property FilterLabel As Label
         Public Property FilterPrefix As String
@@ -106,7 +117,15 @@ Namespace TORTERIO
                         Where Not ExcludeColumns.Contains(c.ColumnName)
                         Select "Convert([" & c.ColumnName.Replace("]", "\]") & "], 'System.String') LIKE '%" & search & "%'"
             dt.DefaultView.RowFilter = If(search = "", "", String.Join(" OR ", terms))
-            If FilterLabel IsNot Nothing Then FilterLabel.Text = "Anzahl: " & dt.DefaultView.Count
+        End Sub
+
+        Private Sub Datagrid_DataSourceChanged(sender As Object, e As EventArgs) Handles Datagrid.DataSourceChanged
+            m_View = TryCast(Datagrid.DataSource, DataTable)?.DefaultView
+            ShowCount()
+        End Sub
+
+        Private Sub ShowCount() Handles m_View.ListChanged
+            If m_View IsNot Nothing AndAlso FilterLabel IsNot Nothing Then FilterLabel.Text = "Anzahl: " & m_View.Count
         End Sub
     End Class
 

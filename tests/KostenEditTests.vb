@@ -23,9 +23,11 @@ Public Class KostenEditTests
     Public Sub ListsCurrentCostCentresOrAllWithExpiredRed()
         Dim f = Open()
         Assert.Equal({"00100", "00200", "12345678"}, Ids(f))
+        Assert.Equal("Anzahl: 3", Find(Of Label)(f, "lbAnzahl").Text)
         Assert.Equal("Rathaus,Schule,", Grid(f).Rows(0).Cells("colWirtschaftskoerper").Value)
         Find(Of CheckBox)(f, "chkShowAbgelaufene").Checked = True
         Assert.Equal({"00100", "00200", "00400", "12345678"}, Ids(f))
+        Assert.Equal("Anzahl: 4", Find(Of Label)(f, "lbAnzahl").Text)
         Dim unused = Grid(f).Rows(2).Cells("colGueltigBis").FormattedValue & Grid(f).Rows(1).Cells("colGueltigBis").FormattedValue
         Assert.Equal(Color.Red, Grid(f).Rows(2).DefaultCellStyle.BackColor)
         Assert.NotEqual(Color.Red, Grid(f).Rows(1).DefaultCellStyle.BackColor)
@@ -40,6 +42,9 @@ Public Class KostenEditTests
         Click(f, "cmdAdd")
         Dim added = DirectCast(Grid(f).DataSource, DataTable).Rows.Cast(Of DataRow).Single(Function(r) r.RowState = DataRowState.Added)
         Assert.Equal("00123", added("ID"))
+        Dim newRow = Grid(f).Rows(Array.IndexOf(Ids(f), "00123"))
+        Assert.IsType(Of Bitmap)(newRow.Cells("colDelete").FormattedValue)
+        Assert.Equal("Anzahl: 4", Find(Of Label)(f, "lbAnzahl").Text)
         Assert.Equal("ORG-A", added("ogroup"))
         Assert.Equal(New Date(Today.Year, 1, 1), added("gültigAb"))
         Assert.Equal(New Date(Today.Year + 20, 12, 31), added("gültigBis"))

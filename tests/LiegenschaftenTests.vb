@@ -30,7 +30,9 @@ Public Class LiegenschaftenTests
 
     <Fact>
     Public Sub TicksShowForTheFirstAndALaterCostCentre()
-        Assert.Equal({"000100", "000200"}, Ticked(Open("00100"), "colLiegID"))
+        Dim f = Open("00100")
+        Assert.Equal({"000100", "000200"}, Ticked(f, "colLiegID"))
+        Assert.Equal("Anzahl: 3", Find(Of Label)(f, "lbAnzahl").Text)
         Exec(ds, "insert into T_KOSTEN_LIEGENSCHAFT (KOSTENID, RKVID) values ('12345678', '000300')")
         Assert.Equal({"000300"}, Ticked(Open("12345678"), "colLiegID"))
     End Sub
