@@ -138,7 +138,9 @@ Public Class FKostenstelleLiegenschaften
     Private Sub Speichern()
         Try
             Dim saved As Boolean = False
-            If radKostenstelle.Checked Then
+            ' The grid's columns tell the direction it was loaded for; on a switch the radio
+            ' button already shows the other one.
+            If Me.dgKosten.Columns.Contains("colLiegID") Then
                 ' All assignments of the selected entry are deleted first, and then only the
                 ' ticked rows are inserted again. Unticked rows therefore drop out of the stored
                 ' assignment.
@@ -151,7 +153,7 @@ Public Class FKostenstelleLiegenschaften
                         End If
                     End If
                 Next
-            ElseIf radKostenstelle.Checked = False Then
+            ElseIf Me.dgKosten.Columns.Contains("colKostenID") Then
                 DBLayer.DeleteLiegenschaftKostenstellezuweisung(m_ds, m_GeladenID)
                 For Each row As DataGridViewRow In Me.dgKosten.Rows
                     If Not IsDBNull(row.Cells("colCHK").Value) Then
@@ -198,14 +200,18 @@ Public Class FKostenstelleLiegenschaften
         Speichern()
     End Sub
 
+    Private Sub FrageSpeichern()
+        If Me.cmdSave.Enabled = True Then
+            Dim Result As Integer = MsgBox("Änderungen wurden noch nicht gespeichert." & vbCrLf & "Wollen Sie die Änderungen speichern?", MsgBoxStyle.Question + MsgBoxStyle.YesNo)
+            If Result = MsgBoxResult.Yes Then
+                Speichern()
+            End If
+        End If
+    End Sub
+
     Private Sub cmbKostenstellen_SelectedIndexChanged(sender As Object, e As EventArgs)
         Try
-            If Me.cmdSave.Enabled = True Then
-                Dim Result As Integer = MsgBox("Änderungen wurden noch nicht gespeichert." & vbCrLf & "Wollen Sie die Änderungen speichern?", MsgBoxStyle.Question + MsgBoxStyle.YesNo)
-                If Result = MsgBoxResult.Yes Then
-                    Speichern()
-                End If
-            End If
+            FrageSpeichern()
             If radKostenstelle.Checked = True Then
                 LoadDaten()
             Else
@@ -254,6 +260,10 @@ Public Class FKostenstelleLiegenschaften
     End Sub
 
     Private Sub radKostenstelle_CheckedChanged(sender As Object, e As EventArgs)
+        ' Asks while the grid still holds the ticks; the combo's rebinding below then has nothing
+        ' left to ask about.
+        FrageSpeichern()
+        Me.cmdSave.Enabled = False
         If radKostenstelle.Checked Then
             Me.Label1.Text = "Kostenstelle"
             ' AutoGenerateColumns is off, so the grid shows only the columns added below. The old

@@ -224,6 +224,11 @@ Namespace TORTERIO.BLL
                 CheckBoxRenderer.DrawCheckBox(graphics, New Point(cellBounds.X + (cellBounds.Width - 13) \ 2, cellBounds.Y + (cellBounds.Height - 13) \ 2), state)
             End Sub
 
+            ''' <summary>Mono's grid writes this back when the edit ends: the number as it stands, so a click's flip stays.</summary>
+            Public Overrides Function GetEditingCellFormattedValue(ByVal context As DataGridViewDataErrorContexts) As Object
+                Return If(IsNumber, CDec(Value) <> 0, MyBase.GetEditingCellFormattedValue(context))
+            End Function
+
             Protected Overrides Sub OnContentClick(ByVal e As DataGridViewCellEventArgs)
                 If Not IsNumber OrElse [ReadOnly] Then
                     MyBase.OnContentClick(e)

@@ -15,9 +15,14 @@ Public Class LiegenschaftenTests
         Return Grid(f).Rows.Cast(Of DataGridViewRow).Where(Function(r) CBool(r.Cells("colCHK").Value)).Select(Function(r) CStr(r.Cells(idColumn).Value)).OrderBy(Function(x) x).ToArray()
     End Function
 
+    ''' <summary>Ticks as a click does under Mono: the cell goes into edit mode, flips, and the edit ends.</summary>
     Private Shared Sub Tick(f As Form, row As Integer, value As Boolean)
-        Grid(f).Rows(row).Cells("colCHK").Value = value
-        Grid(f).BindingContext(Grid(f).DataSource).EndCurrentEdit()
+        Dim dg = Grid(f)
+        dg.CurrentCell = dg.Rows(row).Cells("colCHK")
+        dg.BeginEdit(False)
+        If CBool(dg.CurrentCell.Value) <> value Then ClickCell(dg, "colCHK", row)
+        dg.EndEdit()
+        dg.BindingContext(dg.DataSource).EndCurrentEdit()
     End Sub
 
     Private Function Assigned(column As String, where As String) As String()
@@ -66,6 +71,28 @@ Public Class LiegenschaftenTests
         Click(f, "cmdSave")
         Assert.Equal({"00100", "00200"}, Assigned("KOSTENID", "RKVID = '000200'"))
         Assert.Equal({"000100"}, Assigned("RKVID", "KOSTENID = '00100' and RKVID <> '000200'"))
+    End Sub
+
+    <Fact>
+    Public Sub YesOnSwitchingModeSavesTheLoadedEntryNoDropsTheTicks()
+        Dim f = Open("00200")
+        Tick(f, 2, True)
+        p.Answer(DialogResult.Yes)
+        Find(Of RadioButton)(f, "radLiegenschaft").Checked = True
+        Assert.Equal({"000300"}, Assigned("RKVID", "KOSTENID = '00200'"))
+        Assert.Equal("000300", Find(Of ComboBox)(f, "cmbKostenstellen").SelectedValue)
+        Assert.Equal({"00200"}, Ticked(f, "colKostenID"))
+        Tick(f, 0, True)
+        p.Answer(DialogResult.Yes)
+        Find(Of RadioButton)(f, "radKostenstelle").Checked = True
+        Assert.Equal({"00100", "00200"}, Assigned("KOSTENID", "RKVID = '000300'"))
+        Assert.Equal({"000100", "000200", "000300"}, Assigned("RKVID", "KOSTENID = '00100'"))
+        Tick(f, 0, False)
+        p.Answer(DialogResult.No)
+        Find(Of RadioButton)(f, "radLiegenschaft").Checked = True
+        Assert.Equal({"000100", "000200", "000300"}, Assigned("RKVID", "KOSTENID = '00100'"))
+        Assert.Equal(5, p.Texts.Count)
+        Assert.Equal({"Speichern erfolgreich"}, p.Texts.Where(Function(t) Not t.StartsWith("Änderungen wurden noch nicht gespeichert.")).Distinct())
     End Sub
 
     <Fact>
