@@ -33,6 +33,34 @@ Namespace TORTERIO
             If TypeOf e.Value Is Icon AndAlso e.DesiredType Is GetType(Image) Then e.Value = DirectCast(e.Value, Icon).ToBitmap()
         End Sub
 
+        ''' <summary>
+        ''' Mono's grid leaves ColumnHeader columns out of the room that Fill columns share, so a Fill
+        ''' column pushed the rest out of the scroll range: such a column keeps the width of its header,
+        ''' as on the .NET Framework, without taking part in Mono's auto-sizing.
+        ''' </summary>
+        Protected Overrides Sub OnColumnAdded(ByVal e As DataGridViewColumnEventArgs)
+            If e.Column.AutoSizeMode = DataGridViewAutoSizeColumnMode.ColumnHeader Then e.Column.AutoSizeMode = DataGridViewAutoSizeColumnMode.None
+            MyBase.OnColumnAdded(e)
+        End Sub
+
+        ''' <summary>Mono's grid does not refit AllCells and Fill columns to the rows it has just bound; a layout does.</summary>
+        Protected Overrides Sub OnDataBindingComplete(ByVal e As DataGridViewBindingCompleteEventArgs)
+            MyBase.OnDataBindingComplete(e)
+            PerformLayout()
+        End Sub
+
+        ''' <summary>
+        ''' Mono's grid counts hidden columns as taking room, so a click right of one scrolled the grid
+        ''' sideways although every column fits, with no scroll bar to scroll back: that scroll is undone.
+        ''' </summary>
+        Protected Overrides Sub OnScroll(ByVal e As ScrollEventArgs)
+            MyBase.OnScroll(e)
+            If e.ScrollOrientation = ScrollOrientation.HorizontalScroll AndAlso e.NewValue <> 0 AndAlso Not HorizontalScrollBar.Visible Then
+                HorizontalScrollBar.Value = 0
+                OnResize(EventArgs.Empty)
+            End If
+        End Sub
+
         Public Shadows ReadOnly Property Columns As ColumnCollection
             Get
                 Return DirectCast(MyBase.Columns, ColumnCollection)

@@ -64,6 +64,13 @@ Public Class ImportExportTests
         Assert.Equal({"00100", "00200"}, Shown(f))
         Assert.Equal({"Verwaltung", "Schulamt"}, Shown(f, "colName"))
         Dim dg = Grid(f)
+        ' Laid out as on .NET: whole IDs, the Fill column leaves room for every other column, and
+        ' choosing in the last one scrolls nothing out of sight.
+        Pump()
+        Assert.True(dg.Columns("colID").Width >= TextRenderer.MeasureText("00100", dg.Font).Width)
+        Assert.True(dg.RowHeadersWidth + dg.Columns.Cast(Of DataGridViewColumn).Where(Function(c) c.Visible).Sum(Function(c) c.Width) <= dg.ClientSize.Width)
+        dg.CurrentCell = dg.Rows(0).Cells("colneu")
+        Assert.Equal(0, dg.HorizontalScrollingOffset)
         dg.Rows(0).Cells("colneu").Value = True
         Click(f, "cmdImport")
         Assert.Equal("Es ist nicht für jede Kostenstellen eine Auswahl getroffen worden, bzw. gibt es zuviele Zuordnungen. ", p.Texts.Last())
