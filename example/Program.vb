@@ -6,6 +6,7 @@ Imports System.Globalization
 Imports System.Threading
 Imports TORTERIO
 Imports TORTERIO.BLL
+Imports TORTERIO.BLL.Common
 Imports TORTERIO.PlugInLib
 Imports TORTERIO.XMLStructure
 Imports TORTERIO.XMLStructure.XMLDocument
@@ -34,6 +35,7 @@ Public Class FHost
     Private ReadOnly m_Rooms As New DataGridView With {.Name = "dgRooms", .Dock = DockStyle.Fill, .ReadOnly = True, .AllowUserToAddRows = False,
                                                        .SelectionMode = DataGridViewSelectionMode.FullRowSelect, .AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.AllCells}
     Private ReadOnly m_Version As New NumericUpDown With {.Name = "numVersion", .Maximum = Integer.MaxValue}
+    Private ReadOnly m_GVers As New TextBox With {.Name = "tbGVers"}
     Private m_Plan As XMLDoc
 
     Public Sub New(ByVal dbFile As String, ByVal userName As String)
@@ -55,7 +57,9 @@ Public Class FHost
         AddButton(bar, "cmdPlanClose", "Plan schließen", AddressOf ClosePlan)
         bar.Controls.Add(New Label With {.Text = "Kostenversion:", .AutoSize = True, .Margin = New Padding(12, 8, 0, 0)})
         bar.Controls.Add(m_Version)
-        AddButton(bar, "cmdBerichte", "Berichte", Sub() m_Plugin.Reports_Click(Me, New RkvDesktopBridge.ShowReportEventArgs(CInt(m_Version.Value))))
+        bar.Controls.Add(New Label With {.Text = "Grobbelegungsversion:", .AutoSize = True, .Margin = New Padding(12, 8, 0, 0)})
+        bar.Controls.Add(m_GVers)
+        AddButton(bar, "cmdBerichte", "Berichte", AddressOf ShowReports)
         Controls.Add(m_Rooms)
         Controls.Add(bar)
         Controls.Add(m_Plugin)
@@ -81,6 +85,13 @@ Public Class FHost
         Dim e As New RkvDesktopBridge.ModuleDialogEventArgs(dialogName)
         m_Plugin.OnShowModuleDialog(Me, e)
         If e.ShouldReload Then Reload()
+    End Sub
+
+    ''' <summary>The host keeps the Grobbelegungsversion in the session (left empty: none) and opens the reports.</summary>
+    Private Sub ShowReports()
+        Dim gvers As Integer
+        SessionService.Set("GVERS", If(Integer.TryParse(m_GVers.Text, gvers), CObj(gvers), Nothing))
+        m_Plugin.Reports_Click(Me, New RkvDesktopBridge.ShowReportEventArgs(CInt(m_Version.Value)))
     End Sub
 
     Private Sub ChoosePlan()
@@ -121,7 +132,10 @@ Public Class FHost
         m_Rooms.DataSource = dt
         m_Rooms.DefaultCellStyle.WrapMode = DataGridViewTriState.True
         m_Rooms.AutoResizeColumns(DataGridViewAutoSizeColumnsMode.AllCells)
-        m_Rooms.AutoResizeRows(DataGridViewAutoSizeRowsMode.AllCells)
+        ' Mono's AutoResizeRows leaves lines out: each row takes the height of its tallest text.
+        For Each row As DataGridViewRow In m_Rooms.Rows
+            row.Height = row.Cells.Cast(Of DataGridViewCell).Max(Function(c) TextRenderer.MeasureText(CStr(c.Value), m_Rooms.Font).Height) + 6
+        Next
     End Sub
 
     Private Shared Function Value(ByVal props As Dictionary(Of String, PropertyValue), ByVal name As String) As String
