@@ -129,6 +129,7 @@ Public Class FKostenEdit
                     FUgroup.ShowDialog()
                     ' Assigning the cell raises CellValueChanged, which enables saving.
                     dgKosten.Rows(e.RowIndex).Cells("colUgroup").Value = FUgroup.AuswahlString
+                    FUgroup.Dispose()
 
                 ElseIf dgKosten.Columns(e.ColumnIndex).Name = "colSucheOgroup" Then
                     Dim sql = "select distinct ogroup from t_kosten where  len(ogroup) > 0 order by ogroup"
@@ -137,6 +138,7 @@ Public Class FKostenEdit
                     Dim Fogroup As New TORTERIO.BLL.FAuswahl(m_ds, "OGroupauswahl", My.Resources.Kostenstellenmanagement, "Auswahl OGroup", sql, dtSpalten, "Ogroup")
                     Fogroup.ShowDialog()
                     dgKosten.Rows(e.RowIndex).Cells("colOgroup").Value = Fogroup.AuswahlString
+                    Fogroup.Dispose()
 
 
                 ElseIf dgKosten.Columns(e.ColumnIndex).Name = "colRechte" Then
@@ -146,6 +148,7 @@ Public Class FKostenEdit
                     FWirtschaftskoerper.Icon = My.Resources.lieg_ico
 
                     FWirtschaftskoerper.ShowDialog()
+                    FWirtschaftskoerper.Dispose()
                     ' Reloads because the properties dialog may have changed the assigned
                     ' Liegenschaften.
                     LoadDG()
@@ -168,7 +171,7 @@ Public Class FKostenEdit
         Try
             If dgKosten.Columns(e.ColumnIndex).Name = "colDelete" Then
                 ' New rows that have not been saved show a blank image instead of the delete icon.
-                If m_dt.Rows(e.RowIndex).RowState = DataRowState.Added Then
+                If DirectCast(dgKosten.Rows(e.RowIndex).DataBoundItem, DataRowView).Row.RowState = DataRowState.Added Then
                     e.Value = My.Resources.blank
                 End If
             ElseIf dgKosten.Columns(e.ColumnIndex).Name = "colGueltigBis" Then
@@ -189,10 +192,10 @@ Public Class FKostenEdit
             If tbKostenstelle.Text.ToString <> String.Empty Then
                 Dim dr As DataRow = m_dt.NewRow
                 If chkAuffuellen.Checked Then
-                    ' Prefixes 13 zeros and keeps the rightmost tbStellen characters. With 5
+                    ' Prefixes tbStellen zeros and keeps the rightmost tbStellen characters. With 5
                     ' places, "123" becomes "00123". A longer input loses its leftmost characters,
                     ' so "1234567" becomes "34567".
-                    dr.Item("ID") = Microsoft.VisualBasic.Strings.Right("0000000000000" & tbKostenstelle.Text.ToString, Convert.ToInt32(tbStellen.Value))
+                    dr.Item("ID") = Microsoft.VisualBasic.Strings.Right(New String("0"c, Convert.ToInt32(tbStellen.Value)) & tbKostenstelle.Text.ToString, Convert.ToInt32(tbStellen.Value))
                 Else
                     dr.Item("ID") = tbKostenstelle.Text
                 End If
@@ -241,24 +244,25 @@ Public Class FKostenEdit
     Private Sub cmdSave_Click(sender As Object, e As EventArgs) Handles cmdSave.Click
         Try
             Dim success As Boolean = False
-            ' Only Added and Modified rows are written. Unchanged rows are skipped.
+            ' Only Added and Modified rows are written. Unchanged rows are skipped. Each row that
+            ' was written is accepted on its own, so a row that failed stays pending for the next
+            ' Speichern.
             For Each dr As DataRow In m_dt.Rows
                 Select Case dr.RowState
                     Case DataRowState.Added
-                        If InsertUpdateKostenstelle(m_ds, dr, True, False, Convert.ToInt32(tbStellen.Value)) Then success = True
+                        If InsertUpdateKostenstelle(m_ds, dr, True, False, Convert.ToInt32(tbStellen.Value)) Then success = True : dr.AcceptChanges()
                     Case DataRowState.Modified
-                        If InsertUpdateKostenstelle(m_ds, dr, False, False, Convert.ToInt32(tbStellen.Value)) Then success = True
+                        If InsertUpdateKostenstelle(m_ds, dr, False, False, Convert.ToInt32(tbStellen.Value)) Then success = True : dr.AcceptChanges()
                 End Select
             Next
 
             ' Stays False if no row was written. The changes then stay pending and the buttons
-            ' stay enabled.
+            ' stay enabled; after a partial save they stay enabled while rows are pending.
             If success Then
-                m_dt.AcceptChanges()
                 DialogResult = DialogResult.OK
                 MsgBox("Speichern erfolgreich.", MsgBoxStyle.Information)
-                cmdSave.Enabled = False
-                cmdVerwerfen.Enabled = False
+                cmdSave.Enabled = m_dt.GetChanges() IsNot Nothing
+                cmdVerwerfen.Enabled = cmdSave.Enabled
             End If
         Catch ex As Exception
             LogHandler.ShowError(GetType(FKostenEdit), "Fehler beim Update der Daten", ex)

@@ -88,6 +88,21 @@ Public Class KostenEditTests
     End Sub
 
     <Fact>
+    Public Sub ARowThatFailsToSaveStaysPendingForTheNextSave()
+        Exec(ds, "create trigger gesperrt before update on T_KOSTEN when old.ID = '00200' begin select raise(abort, 'gesperrt'); end")
+        Dim f = Open()
+        SetCell(Grid(f), 0, "colKostenName", "Verwaltung Neu")
+        SetCell(Grid(f), 1, "colKostenName", "Schulamt Neu")
+        Click(f, "cmdSave")
+        Assert.Equal("Verwaltung Neu", Scalar(ds, "select NAME from T_KOSTEN where ID = '00100'"))
+        Assert.True(Find(Of Button)(f, "cmdSave").Enabled)
+        Exec(ds, "drop trigger gesperrt")
+        Click(f, "cmdSave")
+        Assert.Equal("Schulamt Neu", Scalar(ds, "select NAME from T_KOSTEN where ID = '00200'"))
+        Assert.False(Find(Of Button)(f, "cmdSave").Enabled)
+    End Sub
+
+    <Fact>
     Public Sub DeleteColumnRetiresAfterYesOnly()
         Dim f = Open()
         p.Answer(DialogResult.No, DialogResult.Yes)
