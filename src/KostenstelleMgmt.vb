@@ -23,6 +23,11 @@ Public Class KostenstelleMgmt
     Dim m_Versanzeige As String = ""
 
     ''' <summary>
+    ''' The version text of each open report window, keyed by FReports.ID.
+    ''' </summary>
+    Private m_Versanzeigen As New Dictionary(Of Guid, String)
+
+    ''' <summary>
     ''' All open report windows, keyed by FReports.ID. Arrange, minimize and restore act on these
     ''' entries.
     ''' </summary>
@@ -45,10 +50,12 @@ Public Class KostenstelleMgmt
                 ' The desktop reloads only when the edit dialog ends with OK. The import/export
                 ' dialog never requests a reload.
                 e.ShouldReload = tFrmEdit.ShowDialog(Me) = System.Windows.Forms.DialogResult.OK
+                tFrmEdit.Dispose()
             ElseIf e.DialogName = "KostenstellenImportExport" Then
                 Dim tFrmIE = New FImportExport(m_ds)
                 tFrmIE.StartPosition = FormStartPosition.CenterParent
                 tFrmIE.ShowDialog(Me)
+                tFrmIE.Dispose()
             End If
 
         Catch ex As Exception
@@ -114,6 +121,7 @@ Public Class KostenstelleMgmt
             ' This drops a trailing ", " from the version text, e.g. " Vernr.: 12, " becomes "
             ' Vernr.: 12". The prefix guarantees at least two characters.
             If m_Versanzeige.Substring(m_Versanzeige.Length - 2, 2) = ", " Then m_Versanzeige = m_Versanzeige.Substring(0, m_Versanzeige.Length - 2)
+            m_Versanzeigen(m_tRepForm.ID) = m_Versanzeige
 
             m_ReportWindows.Add(m_tRepForm.ID, m_tRepForm)
 
@@ -122,6 +130,8 @@ Public Class KostenstelleMgmt
             m_tRepForm.Show()
 
         Catch ex As Exception
+            ' A window created before the failure was never shown or registered.
+            If m_tRepForm IsNot Nothing AndAlso Not m_ReportWindows.ContainsKey(m_tRepForm.ID) Then m_tRepForm.Dispose()
             MsgBox("Keine Liegenschafts oder Objektdaten in Plan gefunden!" & vbNewLine & ex.Message, MsgBoxStyle.Information, "")
         End Try
 
@@ -141,6 +151,7 @@ Public Class KostenstelleMgmt
             ' entry there would throw.
             If m_ReportWindows.ContainsKey(tID) AndAlso tForm.Tag <> "IGNORE" Then
                 m_ReportWindows.Remove(tID)
+                m_Versanzeigen.Remove(tID)
             End If
 
         Catch
@@ -258,6 +269,7 @@ Public Class KostenstelleMgmt
 
             Next
             m_ReportWindows.Clear()
+            m_Versanzeigen.Clear()
         Catch ex As Exception
 
         End Try
@@ -309,7 +321,7 @@ Public Class KostenstelleMgmt
             tCurrForm.WindowState = FormWindowState.Normal
 
             '] linke Kante ist abhängig von der laufenden Nummer
-            tCurrForm.Location = New Point((iWidth * iCount), 0)
+            tCurrForm.Location = New Point(tWorkArea.Left + (iWidth * iCount), tWorkArea.Top)
             '] Fensterbreite muß natürlich abhängig von der Anzahl
             '] der Fenster sein.
             '] die Fensterhöhe wird aus dem erst gefundenen Bildschirm
@@ -357,18 +369,19 @@ Public Class KostenstelleMgmt
     ''' Berichtsparameter Überarbeitung: Hier das Intervall für das Berichtsfilterdatum festlegen. 
     ''' </summary>
     Private Sub SetVersParameter(sender As Object, e As EventArgs)
-        ' The parameters always go to m_tRepForm, the window opened last by Reports_Click. sender
-        ' is only used for the date controls below.
-        m_tRepForm.ReportParameters.Clear()
+        ' The parameters go to the window whose report selection raised the event, with that
+        ' window's version text.
+        Dim tRepForm = DirectCast(DirectCast(sender, ucReports).FindForm, FReports)
+        tRepForm.ReportParameters.Clear()
 
         'Wird die Variable VersAnzeige nicht gebraucht so wird sie anders benannt der wert aber bleibt immer noch in der DB (die Vers werden gleichzeitig auch in den verschiedenen Tabellen gespeichert)
 
-        If m_tRepForm.SelectedReport.ToString.ToLower.Contains("kostenstellenbericht ") Then
+        If tRepForm.SelectedReport.ToString.ToLower.Contains("kostenstellenbericht ") Then
             ' The check needs "kostenstellenbericht " with a trailing space, so
             ' "kostenstellenbericht_änderungen" gets an empty VersAnzeige.
-            m_tRepForm.ReportParameters.Add(New Microsoft.Reporting.WinForms.ReportParameter("VersAnzeige", m_Versanzeige))
+            tRepForm.ReportParameters.Add(New Microsoft.Reporting.WinForms.ReportParameter("VersAnzeige", m_Versanzeigen(tRepForm.ID)))
         Else
-            m_tRepForm.ReportParameters.Add(New Microsoft.Reporting.WinForms.ReportParameter("VersAnzeige", ""))
+            tRepForm.ReportParameters.Add(New Microsoft.Reporting.WinForms.ReportParameter("VersAnzeige", ""))
         End If
 
         ' sender must be a ucReports. There is no Try here, so any other sender throws to the

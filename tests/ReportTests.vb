@@ -30,9 +30,9 @@ Public Class ReportTests
         PropertyService.Set("RKVView.Kostmanagement.ShowReportWarnings", True)
     End Sub
 
-    Private Function OpenReport() As FReports
+    Private Function OpenReport(Optional version As Integer = 11) As FReports
         Dim before = Application.OpenForms.OfType(Of FReports).ToList()
-        m_Plugin.Reports_Click(Me, New RkvDesktopBridge.ShowReportEventArgs(11))
+        m_Plugin.Reports_Click(Me, New RkvDesktopBridge.ShowReportEventArgs(version))
         Return Application.OpenForms.OfType(Of FReports).Except(before).SingleOrDefault()
     End Function
 
@@ -119,8 +119,14 @@ Public Class ReportTests
     <Fact>
     Public Sub VersAnzeigeAndDateControlsFollowTheReport()
         Dim rep = OpenReport()
+        Exec(ds, "insert into T_FM_VERSION values (15, 4, '000100', '4', 'Kosten neu', 0)")
+        Dim newer = OpenReport(15)
         Run(rep, "Kostenstellenbericht Liste")
         Assert.Equal(" Vernr.: 3", rep.ReportParameters.Single(Function(x) x.Name = "VersAnzeige").Value)
+        Assert.Empty(newer.ReportParameters)
+        Run(newer, "Kostenstellenbericht Liste")
+        Assert.Equal(" Vernr.: 4", newer.ReportParameters.Single().Value)
+        Assert.Equal(" Vernr.: 3", rep.ReportParameters.Single().Value)
         Assert.False(rep.Reports.dtpVon.Visible)
         Run(rep, "kostenstellenbericht_änderungen")
         Assert.Equal("", rep.ReportParameters.Single().Value)
