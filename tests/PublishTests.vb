@@ -13,13 +13,13 @@ Public Class PublishTests
     Public Sub New()
         Exec(ds, "update T_KOSTEN set BEREICH = 'B' || ID, BESCHREIBUNG = 'Text ' || ID")
         Exec(ds, "insert into T_KOSTEN (ID, NAME, BEREICH) values ('00300', 'Bäder', 'B3')")
-        Exec(ds, "insert into QRR_RAUM values ('00010001000001R001', 37.02), ('00010001000001R002', 20), ('00010001000002R001', 10), ('00020001000001R001', 5)")
+        Exec(ds, "insert into QRR_RAUM values ('00010001000001R001', 37.02), ('00010001000001R002', 20), ('00010001000002R001', 10), ('00020001000001R001', 5), ('00010001000001R003', NULL)")
         Exec(ds, "insert into QRR_PARKPLATZ values ('00010001000001P001', 12.5)")
         Exec(ds, "insert into T_FM_VERSION values (11, 4, '000100', '3', 'Kosten 2026', 1), (12, 1, '000100', '3', 'Grob 2026', 1)")
         Exec(ds, "insert into T_FM_BELEGKOSTEN (RKV_ID, KOSTEN_ID, VERS_ID, PROZENT) values " &
                  "('00010001000001R001', '00100', 11, 33.333), ('00010001000001R001', '00200', 11, 33.333), ('00010001000001R001', '00300', 11, 33.333), " &
                  "('00010001000001R002', '00100', 11, 100), ('00010001000002R001', '00200', 11, 50.006), ('00010001000002R001', '00300', 11, 50.006), " &
-                 "('00010001000001P001', '00300', 11, 100), ('00020001000001R001', '00100', 12, 100)")
+                 "('00010001000001P001', '00300', 11, 100), ('00020001000001R001', '00100', 12, 100), ('00010001000001R003', '00200', 11, 100)")
         Dim file = Path.Combine(Path.GetTempPath(), "plan-" & Guid.NewGuid.ToString & ".xml")
         IO.File.WriteAllText(file, "<plan><room key=""00010001000001R001""/><room key=""00010001000001R002""/><room key=""00010001000002R001""/><room key=""00010001000001P001""/></plan>")
         m_Plan = New XMLDoc(file)
@@ -50,7 +50,8 @@ Public Class PublishTests
         Assert.Equal("U1", room("UGroup"))
         Assert.Equal("Bäder", Published("00010001000001P001")("KOST"))
         Assert.Null(Published("00020001000001R001"))
-        Assert.Equal({"Eigenschaftenfärbung|KOSTMan", "Beschriften|FLMan"}, m_Manager.Triggers.Distinct())
+        Assert.Equal("KSt0: 00200 100,00%", Published("00010001000001R003")("KOSTS2"))
+        Assert.Equal({"Eigenschaftenfärbung|KOSTMan", "Beschriften|KOSTMan"}, m_Manager.Triggers.Distinct())
         Assert.Contains("KOSTMan", m_Changed)
         Assert.Empty(p.Texts)
     End Sub

@@ -219,12 +219,15 @@ Namespace Kostenstellenmanagement
                     KostManProps = New Dictionary(Of String, PropertyValue)
 
                     Dim prozentFlaeche = From PFlaechkodr In ugruppe.Group
+                                         Where Not IsDBNull(PFlaechkodr.Item("FLAECHE"))
                                          Select Math.Round(CDbl(PFlaechkodr.Item("FLAECHE")) / 100 * Math.Round(CDbl(PFlaechkodr.Item("PROZENT")), 2), 2)
 
                     Dim FlaecheFlo As Double = prozentFlaeche.Sum(Function(flaeche) flaeche)
                     FlaecheFlo = Math.Round(FlaecheFlo, 2)
 
-                    Dim diffsum As Double = Math.Round(firstkostRow.Item("FLAECHE") - FlaecheFlo, 2)
+                    ' A room without an area has no rounding difference; GetKostRowInfo then shows
+                    ' the shares alone.
+                    Dim diffsum As Double = If(IsDBNull(firstkostRow.Item("FLAECHE")), 0, Math.Round(firstkostRow.Item("FLAECHE") - FlaecheFlo, 2))
 
                     For Cnt As Integer = 0 To ugruppe.Group.Count - 1
 
@@ -298,7 +301,7 @@ Namespace Kostenstellenmanagement
 
                 'Eigenschafts-färbung triggern.
                 m_PManager.PublishInformation("Eigenschaftenfärbung", "KOSTMan", Nothing, Nothing)
-                m_PManager.PublishInformation("Beschriften", "FLMan", Nothing, Nothing)
+                m_PManager.PublishInformation("Beschriften", "KOSTMan", Nothing, Nothing)
                 m_PManager.CollectedDataChanged("KOSTMan")
 
             End If
