@@ -256,8 +256,8 @@ Public Class FImportExport
 
             ' Raising Minimum above the current Value also moves Value up and raises ValueChanged,
             ' which re-runs padding and the current report. Maximum is raised too if Minimum
-            ' exceeds it. With no data rows, shortestID stays Int32.MaxValue.
-            tbStellen.Minimum = shortestID
+            ' exceeds it. A file without data rows leaves Minimum as it is.
+            If dtFile.Rows.Count > 0 Then tbStellen.Minimum = shortestID
             UpdateIDPadding(dtFile)
 
             Return dtFile
@@ -280,12 +280,11 @@ Public Class FImportExport
     Private Sub AddIDPadding(dt As DataTable)
         If Not dt Is Nothing Then
             For Each row As Object In dt.Rows
-                ' Removes spaces, prepends ten zeros, then keeps the rightmost tbStellen.Value
-                ' characters. For example, "47 11" at length 6 becomes "00000000004711" and then
-                ' "004711". A length shorter than the ID drops characters from the left, so
-                ' "123456" at length 5 gives "23456". A length greater than the ID length plus ten
-                ' yields only ID length plus ten characters.
-                row("ID") = Strings.Right("0000000000" & row("ID").ToString().Replace(" ", ""), tbStellen.Value)
+                ' Removes spaces, prepends tbStellen.Value zeros, then keeps the rightmost
+                ' tbStellen.Value characters. For example, "47 11" at length 6 becomes
+                ' "0000004711" and then "004711". A length shorter than the ID drops characters
+                ' from the left, so "123456" at length 5 gives "23456".
+                row("ID") = Strings.Right(New String("0"c, CInt(tbStellen.Value)) & row("ID").ToString().Replace(" ", ""), tbStellen.Value)
             Next
         End If
     End Sub
@@ -606,6 +605,11 @@ Public Class FImportExport
             Case EnumStatusImport.Neu
                 SetVorhandenUnterschiedlichColumns(False)
                 AusgabeKostenstelleNeu()
+                ' Only this report leaves the duplicate check to the grid, whose table holds the
+                ' file's new rows; it can only turn off the cmdImport that the report enabled. The
+                ' other reports check the file itself, and a check of their database rows here
+                ' would hide the duplicate label again.
+                CheckImportForDuplicates(dgKosten.DataSource)
             Case EnumStatusImport.VorhandenUnterschiedlich
                 SetVorhandenUnterschiedlichColumns(True)
                 AusgabeKostenstelleVorhandenNameUnterschiedlich()
@@ -615,9 +619,6 @@ Public Class FImportExport
             Case Else
                 chkPadKostenstelle.Checked = False
         End Select
-        ' This runs on the grid's current table, not on the file. It can only turn off the
-        ' cmdImport that the report enabled. With no grid table it does nothing.
-        CheckImportForDuplicates(dgKosten.DataSource)
     End Sub
 
     Private Sub SetVorhandenUnterschiedlichColumns(inVorhandenUnterschiedlichView As Boolean)
