@@ -61,6 +61,19 @@ Namespace TORTERIO
             End If
         End Sub
 
+        ''' <summary>
+        ''' Mono's grid sorts a bound column by the property of exactly its DataPropertyName and throws
+        ''' on another case ("Name" for NAME), where the .NET Framework's ignores case: the name takes
+        ''' the property's case first.
+        ''' </summary>
+        Public Overrides Sub Sort(ByVal dataGridViewColumn As DataGridViewColumn, ByVal direction As System.ComponentModel.ListSortDirection)
+            If dataGridViewColumn.IsDataBound Then
+                Dim prop = BindingContext(DataSource, DataMember).GetItemProperties().Find(dataGridViewColumn.DataPropertyName, True)
+                If prop IsNot Nothing Then dataGridViewColumn.DataPropertyName = prop.Name
+            End If
+            MyBase.Sort(dataGridViewColumn, direction)
+        End Sub
+
         Public Shadows ReadOnly Property Columns As ColumnCollection
             Get
                 Return DirectCast(MyBase.Columns, ColumnCollection)
