@@ -1,6 +1,6 @@
 Imports GarlaRen
 
-''' <summary>Job 25: DBLayer's Shared functions on a database made from the schema.</summary>
+''' <summary>DBLayer's Shared functions on a database made from the schema.</summary>
 Public Class DBLayerTests
     Inherits DataTest
 

@@ -1,7 +1,7 @@
 Imports System.Text
 Imports GarlaRen
 
-''' <summary>Jobs 17 to 23: CSV import and export (FImportExport).</summary>
+''' <summary>CSV import and export (FImportExport).</summary>
 Public Class ImportExportTests
     Inherits DataTest
 

@@ -1,6 +1,6 @@
 Imports GarlaRen
 
-''' <summary>Jobs 8 to 13 and the editor's end of job 1: the cost-centre editor FKostenEdit.</summary>
+''' <summary>The cost-centre editor FKostenEdit.</summary>
 Public Class KostenEditTests
     Inherits DataTest
 

@@ -1,6 +1,6 @@
 Imports GarlaRen
 
-''' <summary>Jobs 14 to 16: assigning Liegenschaften and cost centres (FKostenstelleLiegenschaften).</summary>
+''' <summary>Assigning Liegenschaften and cost centres (FKostenstelleLiegenschaften).</summary>
 Public Class LiegenschaftenTests
     Inherits DataTest
 

@@ -2,7 +2,7 @@ Imports GarlaRen
 Imports TORTERIO.PlugInLib
 Imports TORTERIO.XMLStructure.XMLDocument
 
-''' <summary>Job 24: KostMan registers the data provider, and PublishAll of a plan reaches every room.</summary>
+''' <summary>KostMan registers the data provider, and PublishAll of a plan reaches every room.</summary>
 Public Class PublishTests
     Inherits DataTest
 

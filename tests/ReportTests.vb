@@ -5,7 +5,7 @@ Imports TORTERIO.BLL.Reporting
 Imports TORTERIO.PlugInLib
 Imports TORTERIO.XMLStructure.XMLDocument
 
-''' <summary>Jobs 3 to 7: report windows opened by KostenstelleMgmt.Reports_Click.</summary>
+''' <summary>Report windows opened by KostenstelleMgmt.Reports_Click.</summary>
 Public Class ReportTests
     Inherits DataTest
 

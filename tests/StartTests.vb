@@ -1,6 +1,6 @@
 Imports GarlaRen
 
-''' <summary>Jobs 1 and 2: the host opens the plug-in's dialogs by name.</summary>
+''' <summary>The host opens the plug-in's dialogs by name.</summary>
 Public Class StartTests
     Inherits DataTest
 
