@@ -141,7 +141,7 @@ Namespace Kostenstellenmanagement
         End Function
 
         ''' <summary>
-        ''' Es wird eine NIE verwendete Methode die die Deklaration des ImFdP-Interfaces erfüllen soll
+        ''' Es wird eine NIE verwendete Methode die die Deklaration des IElementsDataProvider-Interfaces erfüllen soll
         ''' </summary>
         Public Function PublishData(ByVal Doc As XMLDoc) As Integer Implements IElementsDataProvider.PublishData
 
@@ -184,14 +184,14 @@ Namespace Kostenstellenmanagement
 
                 ' Alle Rundungsdifferenzen aufsummieren
                 Dim rundungssumme = From row As DataRow In data
-                                    Group By RKV_ID = row("RKV_ID") Into Group, sumKstRound = Sum(Math.Round(CDbl(row("PROZENT")), 2))
+                                    Group By RKV_ID = row("RKV_ID") Into Group, sumKstRound = Sum(Math.Round(CDbl(row("PROZENT")), KostPrec))
 
-                Dim bereichstDouble = From y In rundungssumme
+                Dim raumGruppen = From y In rundungssumme
                                       Select y.Group, rkvid = y.RKV_ID, y.sumKstRound
                                       Order By rkvid, sumKstRound
 
 
-                For Each ugruppe In bereichstDouble
+                For Each ugruppe In raumGruppen
 
                     Dim firstkostRow As DataRow = ugruppe.Group(0)
                     Dim maxKostRow As DataRow = (From y In ugruppe.Group
@@ -201,7 +201,7 @@ Namespace Kostenstellenmanagement
 
 
                         ''Die Prozentzahlen der vier oder mehr KOSTENstellen runden! 
-                        Dim differenz = Math.Round(100 - ugruppe.sumKstRound, 2)
+                        Dim differenz = Math.Round(100 - ugruppe.sumKstRound, KostPrec)
 
 
                         'zu jemandem 7,8 oder 9ner alles auf Runden! 
@@ -218,23 +218,23 @@ Namespace Kostenstellenmanagement
 
                     KostManProps = New Dictionary(Of String, PropertyValue)
 
-                    Dim prozentFlaeche = From PFlaechkodr In ugruppe.Group
-                                         Where Not IsDBNull(PFlaechkodr.Item("FLAECHE"))
-                                         Select Math.Round(CDbl(PFlaechkodr.Item("FLAECHE")) / 100 * Math.Round(CDbl(PFlaechkodr.Item("PROZENT")), 2), 2)
+                    Dim prozentFlaeche = From dr In ugruppe.Group
+                                         Where Not IsDBNull(dr.Item("FLAECHE"))
+                                         Select Math.Round(CDbl(dr.Item("FLAECHE")) / 100 * Math.Round(CDbl(dr.Item("PROZENT")), KostPrec), AreaPrec)
 
-                    Dim FlaecheFlo As Double = prozentFlaeche.Sum(Function(flaeche) flaeche)
-                    FlaecheFlo = Math.Round(FlaecheFlo, 2)
+                    Dim FlaecheFlo As Double = prozentFlaeche.Sum()
+                    FlaecheFlo = Math.Round(FlaecheFlo, AreaPrec)
 
                     ' A room without an area has no rounding difference; GetKostRowInfo then shows
                     ' the shares alone.
-                    Dim diffsum As Double = If(IsDBNull(firstkostRow.Item("FLAECHE")), 0, Math.Round(firstkostRow.Item("FLAECHE") - FlaecheFlo, 2))
+                    Dim diffsum As Double = If(IsDBNull(firstkostRow.Item("FLAECHE")), 0, Math.Round(firstkostRow.Item("FLAECHE") - FlaecheFlo, AreaPrec))
 
                     For Cnt As Integer = 0 To ugruppe.Group.Count - 1
 
                         Dim kostRow As DataRow = ugruppe.Group(Cnt)
 
                         'Kostenstelle
-                        Kostenstellen += kostRow.Item("NAME").ToString() + " (" + FormatNumber(kostRow.Item("PROZENT"), 2) + "), "
+                        Kostenstellen += kostRow.Item("NAME").ToString() + " (" + FormatNumber(kostRow.Item("PROZENT"), KostPrec) + "), "
                         Kostenstellen2 += vbNewLine + GetKostRowInfo(kostRow, Cnt, If(kostRow.Equals(maxKostRow), diffsum, 0))
                         KostenstellenID &= kostRow.Item("NAME").ToString() & " (" & kostRow.Item("kosten_id") & "), "
                         KostenstellenIDZ += kostRow.Item("kosten_id").ToString() & ", "
@@ -312,10 +312,10 @@ Namespace Kostenstellenmanagement
         Private Function GetKostRowInfo(ByVal dr As DataRow, ByVal Cnt As Integer, ByVal diffArea As Double) As String
 
             If Not IsDBNull(dr.Item("PROZENT")) AndAlso Not IsDBNull(dr.Item("FLAECHE")) Then
-                Dim kostArea As Double = Math.Round((CDbl(dr.Item("FLAECHE")) / 100 * Math.Round(CDbl(dr.Item("PROZENT")), 2)), 2) + diffArea
-                Return "KSt" & Cnt & ": " & dr.Item("KOSTEN_ID") & " " & FormatNumber(CDbl(dr.Item("PROZENT")), 2) & "% " & FormatNumber(kostArea, 2) & "m2"
+                Dim kostArea As Double = Math.Round(CDbl(dr.Item("FLAECHE")) / 100 * Math.Round(CDbl(dr.Item("PROZENT")), KostPrec), AreaPrec) + diffArea
+                Return "KSt" & Cnt & ": " & dr.Item("KOSTEN_ID") & " " & FormatNumber(CDbl(dr.Item("PROZENT")), KostPrec) & "% " & FormatNumber(kostArea, AreaPrec) & "m2"
             ElseIf Not IsDBNull(dr.Item("PROZENT")) Then
-                Return "KSt" & Cnt & ": " & dr.Item("KOSTEN_ID") & " " & FormatNumber(CDbl(dr.Item("PROZENT")), 2) & "%"
+                Return "KSt" & Cnt & ": " & dr.Item("KOSTEN_ID") & " " & FormatNumber(CDbl(dr.Item("PROZENT")), KostPrec) & "%"
             Else
                 Return "KSt" & Cnt & ": " & dr.Item("KOSTEN_ID")
             End If
