@@ -181,11 +181,11 @@ Public Class KostenstelleMgmt
                     ' "R1-K1" -> "A,B".
                     If tMitarbeiter.ContainsKey(dr("rkv_id") & "-" & dr("kosten_id")) Then
 
-                        Dim tCurrntID = tMitarbeiter(dr("rkv_id") & "-" & dr("kosten_id"))
+                        Dim tCurrentIdents = tMitarbeiter(dr("rkv_id") & "-" & dr("kosten_id"))
                         ' A dictionary entry cannot be updated through Add, so the old value is
                         ' removed and the key is added again with the extended list.
                         tMitarbeiter.Remove(dr("rkv_id") & "-" & dr("kosten_id"))
-                        tMitarbeiter.Add(dr("rkv_id") & "-" & dr("kosten_id"), tCurrntID & "," & dr("ident"))
+                        tMitarbeiter.Add(dr("rkv_id") & "-" & dr("kosten_id"), tCurrentIdents & "," & dr("ident"))
 
                     Else
                         tMitarbeiter.Add(dr("rkv_id") & "-" & dr("kosten_id"), dr("ident").ToString)
@@ -194,12 +194,9 @@ Public Class KostenstelleMgmt
 
                 Next
 
-                Dim tBearbeitet As New DataTable
-
-
                 ' Clone copies only the schema. tBearbeitet starts empty with the same columns as
                 ' e.Data.
-                tBearbeitet = e.Data.Clone
+                Dim tBearbeitet As DataTable = e.Data.Clone
 
                 'Bearbeitete Rows neu zusammensetzen. 
                 For Each tOrig As DataRow In e.UpdatedData.Rows
@@ -210,16 +207,12 @@ Public Class KostenstelleMgmt
                     If Not tAlreadyDone.Contains(tOrig("rkv_id") & "-" & tOrig("kosten_id")) Then
 
 
-                        Dim tNewTarowd As DataRow = tBearbeitet.NewRow
-
-                        tNewTarowd = tOrig
-
                         ' The joined ident list is written into the row of e.UpdatedData, which is
                         ' a copy, so e.Data is left unchanged. ImportRow then copies that row into
                         ' tBearbeitet.
-                        tNewTarowd("ident") = tMitarbeiter(tOrig("rkv_ID") & "-" & tOrig("kosten_id"))
+                        tOrig("ident") = tMitarbeiter(tOrig("rkv_ID") & "-" & tOrig("kosten_id"))
 
-                        tBearbeitet.ImportRow(tNewTarowd)
+                        tBearbeitet.ImportRow(tOrig)
 
                         tAlreadyDone.Add(tOrig("rkv_id") & "-" & tOrig("kosten_id"))
 
