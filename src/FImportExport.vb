@@ -71,15 +71,15 @@ Public Class FImportExport
             ' The most frequent ID length comes first. For example, 120 IDs of length 6 and 3 of
             ' length 8 give 6. Ties come back in no defined order.
             strSQL += "order by count(len(id)) desc" & vbNewLine
-            Dim dtBuchungen As DataTable = m_ds.RunQuery(strSQL)
+            Dim dtLaengen As DataTable = m_ds.RunQuery(strSQL)
 
             'If there are no Kostenstelle in the database set padding to 10
-            If dtBuchungen.Rows.Count = 0 Then
+            If dtLaengen.Rows.Count = 0 Then
                 tbStellen.Value = 10
             Else
                 ' A value outside tbStellen's range of 5 to 32 throws ArgumentOutOfRangeException,
                 ' which the Catch reports. Setting Value raises ValueChanged.
-                tbStellen.Value = dtBuchungen.Rows(0)("laenge")
+                tbStellen.Value = dtLaengen.Rows(0)("laenge")
             End If
 
 
@@ -89,11 +89,11 @@ Public Class FImportExport
     End Sub
 
     Private Sub cmdImpAuswahl_Click(sender As Object, e As EventArgs) Handles cmdImpAuswahl.Click
-        Dim UpfotoDialog As New OpenFileDialog
+        Dim importDialog As New OpenFileDialog
         ' The filter has an empty description and the pattern *.csv.
-        UpfotoDialog.Filter = "|*.csv"
-        If UpfotoDialog.ShowDialog = DialogResult.OK Then
-            tbImport.Text = UpfotoDialog.FileName
+        importDialog.Filter = "|*.csv"
+        If importDialog.ShowDialog = DialogResult.OK Then
+            tbImport.Text = importDialog.FileName
             ' When duplicates are found the path is cleared here, so the report below finds an
             ' empty path and only asks for a file. The report reads the file again from
             ' tbImport.Text.
@@ -104,7 +104,6 @@ Public Class FImportExport
 
     Private Sub cmdImport_Click(sender As Object, e As EventArgs) Handles cmdImport.Click
         Try
-            Dim kostenDT As DataTable
             Dim selectionOk As Boolean = True
             If tbImport.Text <> String.Empty Then
 
@@ -115,7 +114,6 @@ Public Class FImportExport
                     selectionOk = True
                 End If
                 If selectionOk = True Then
-                    kostenDT = dgKosten.DataSource
                     For Each dgrV As DataGridViewRow In dgKosten.Rows
                         ' In the Neu report every listed row is inserted and no checkbox is
                         ' consulted.
@@ -159,7 +157,6 @@ Public Class FImportExport
 
         Try
             Dim anzahl As Integer = 0
-            Dim kostenDT As DataTable = dgKosten.DataSource
             For Each dgrV As DataGridViewRow In dgKosten.Rows
                 anzahl = 0
                 ' For example, ticking keineAktion and neu together gives anzahl 2 and False. When
@@ -199,8 +196,8 @@ Public Class FImportExport
     Private Function GetDatatableFromCSV() As DataTable
         Try
             Dim counter As Integer = 1
-            Dim shortestID, currentId As Integer
-            shortestID = Int32.MaxValue
+            Dim shortestLength, currentLength As Integer
+            shortestLength = Int32.MaxValue
             Dim dtFile As New DataTable
             dtFile.Columns.Add("ID")
             dtFile.Columns.Add("UGroup")
@@ -216,7 +213,7 @@ Public Class FImportExport
             dtFile.Columns.Add("origlength")
             ' On .NET Framework, Encoding.Default is the system ANSI code page. The export writes
             ' with the same encoding, so exported files read back unchanged.
-            Dim lines = IO.File.ReadAllLines(tbImport.Text.ToString, Encoding.Default)
+            Dim lines = IO.File.ReadAllLines(tbImport.Text, Encoding.Default)
             For Each linie As String In lines
                 ' The first line must be the header; if the header check fails, no rows are read.
                 If counter = 1 Then
@@ -226,14 +223,13 @@ Public Class FImportExport
                     End If
                 Else
                     Dim row As DataRow = dtFile.NewRow
-                    Dim _data As String = linie.ToString
                     ' There is no quoting, so every semicolon separates fields. A line with fewer
                     ' than seven fields throws, and the Catch returns Nothing. Extra fields are
                     ' ignored, such as the empty one after the export's trailing semicolon.
-                    Dim _arrayData As String() = _data.Split(";")
-                    row("ID") = _arrayData(0).ToString
-                    currentId = _arrayData(0).Length
-                    If currentId < shortestID Then shortestID = currentId
+                    Dim _arrayData As String() = linie.Split(";")
+                    row("ID") = _arrayData(0)
+                    currentLength = _arrayData(0).Length
+                    If currentLength < shortestLength Then shortestLength = currentLength
                     row("UGroup") = _arrayData(1)
                     row("OGroup") = _arrayData(2)
                     row("Name") = _arrayData(3)
@@ -257,7 +253,7 @@ Public Class FImportExport
             ' Raising Minimum above the current Value also moves Value up and raises ValueChanged,
             ' which re-runs padding and the current report. Maximum is raised too if Minimum
             ' exceeds it. A file without data rows leaves Minimum as it is.
-            If dtFile.Rows.Count > 0 Then tbStellen.Minimum = shortestID
+            If dtFile.Rows.Count > 0 Then tbStellen.Minimum = shortestLength
             UpdateIDPadding(dtFile)
 
             Return dtFile
@@ -297,8 +293,7 @@ Public Class FImportExport
 
     Private Function KontrolleUeberschrift(tZeile As String)
         Dim rtnwert
-        Dim _data As String = tZeile.ToString
-        Dim _arrayData As String() = _data.Split(";")
+        Dim _arrayData As String() = tZeile.Split(";")
 
         ' The check ignores case but not surrounding spaces, so " ID" fails. A header with fewer
         ' than seven fields throws IndexOutOfRangeException, which the caller's Catch turns into
@@ -336,17 +331,17 @@ Public Class FImportExport
             dtAusgabe.Columns.Add("gültigAb", GetType(DateTime))
             dtAusgabe.Columns.Add("gültigBis", GetType(DateTime))
             'Fehlermeldung, falls noch kein File ausgewählt wurde
-            If tbImport.Text.ToString <> String.Empty Then
+            If tbImport.Text <> String.Empty Then
                 Dim dtImport As DataTable = GetDatatableFromCSV()
                 Dim dtBE As DataTable = DBLayer.GetAlleKostenstellen(m_ds)
-                Dim kostenstellenImportDict As List(Of String) = CheckImportForDuplicates(dtImport, False)
+                Dim kostenstellenImportIds As List(Of String) = CheckImportForDuplicates(dtImport, False)
                 Dim anzahlRows As Integer = 0
                 For Each rowV As DataRow In dtBE.Rows
                     ' IDs match only as exact strings, so padding the file IDs decides which
                     ' database IDs are found. The rows shown carry the database values, not the
                     ' file's. If the file could not be read, the list is Nothing and Contains
                     ' throws into the Catch.
-                    If kostenstellenImportDict.Contains(rowV("id")) Then
+                    If kostenstellenImportIds.Contains(rowV("id")) Then
                         Dim row As DataRow = dtAusgabe.NewRow
                         row("id") = rowV("id")
                         row("name") = rowV("Name")
@@ -390,7 +385,7 @@ Public Class FImportExport
             dtAusgabe.Columns.Add("gültigAb", GetType(DateTime))
             dtAusgabe.Columns.Add("gültigBis", GetType(DateTime))
             'Fehlermeldung, falls noch kein File ausgewählt wurde
-            If tbImport.Text.ToString <> String.Empty Then
+            If tbImport.Text <> String.Empty Then
                 Dim dtImport As DataTable = GetDatatableFromCSV()
                 Dim dtBE As DataTable = DBLayer.GetAlleKostenstellen(m_ds)
                 Dim listIDBE As New List(Of String)
@@ -459,13 +454,13 @@ Public Class FImportExport
             dtAusgabe.Columns.Add("gültigAb", GetType(DateTime))
             dtAusgabe.Columns.Add("gültigBis", GetType(DateTime))
             'Fehlermeldung, falls noch kein File ausgewählt wurde
-            If tbImport.Text.ToString <> String.Empty Then
+            If tbImport.Text <> String.Empty Then
                 Dim dtImport As DataTable = GetDatatableFromCSV()
                 Dim dtBE As DataTable = DBLayer.GetAlleKostenstellen(m_ds)
-                Dim kostenstellenImportDict As List(Of String) = CheckImportForDuplicates(dtImport, False)
+                Dim kostenstellenImportIds As List(Of String) = CheckImportForDuplicates(dtImport, False)
                 Dim anzahlRows As Integer = 0
                 For Each rowV As DataRow In dtBE.Rows
-                    If kostenstellenImportDict.Contains(rowV("id")) = False Then
+                    If kostenstellenImportIds.Contains(rowV("id")) = False Then
 
                         Dim row As DataRow = dtAusgabe.NewRow
                         row("id") = rowV("id")
@@ -512,7 +507,7 @@ Public Class FImportExport
             dtAusgabe.Columns.Add("gültigAb", GetType(DateTime))
             dtAusgabe.Columns.Add("gültigBis", GetType(DateTime))
             'Fehlermeldung, falls noch kein File ausgewählt wurde
-            If tbImport.Text.ToString <> String.Empty Then
+            If tbImport.Text <> String.Empty Then
                 Dim dtImport As DataTable = GetDatatableFromCSV()
                 Dim dtBE As DataTable = DBLayer.GetAlleKostenstellen(m_ds)
                 Dim kostenstellenImportDict As New Dictionary(Of String, DataRow)
@@ -562,16 +557,16 @@ Public Class FImportExport
         Dim hasDuplicates As Boolean
         Dim duplicateIds As New List(Of String)
         If Not dt Is Nothing Then
-            Dim kostenstellenImportDict As New List(Of String)
+            Dim kostenstellenImportIds As New List(Of String)
             For Each rowV As DataRow In dt.Rows
                 ' IDs match as exact, case-sensitive strings, so "0123" and "123" are different
                 ' and padding changes which IDs collide. duplicateIds gets one entry per repeat:
                 ' an ID found three times is listed twice.
-                If kostenstellenImportDict.Contains(rowV("ID")) Then
+                If kostenstellenImportIds.Contains(rowV("ID")) Then
                     hasDuplicates = True
                     duplicateIds.Add(rowV("ID"))
                 Else
-                    kostenstellenImportDict.Add(rowV("ID"))
+                    kostenstellenImportIds.Add(rowV("ID"))
                 End If
             Next
 
@@ -587,7 +582,7 @@ Public Class FImportExport
                 ToolTip1.SetToolTip(lblDuplikate, "Problemhafte IDs: " & String.Join(", ", duplicateIds))
                 ' Any repeated ID in the checked table blocks the import button; it never enables it.
                 If hasDuplicates Then cmdImport.Enabled = False
-                Return kostenstellenImportDict
+                Return kostenstellenImportIds
             End If
         End If
 
@@ -644,7 +639,7 @@ Public Class FImportExport
 
     Private Sub cmdExport_Click(sender As Object, e As EventArgs) Handles cmdExport.Click
         Try
-            If tbExportpfad.Text.ToString <> String.Empty Then
+            If tbExportpfad.Text <> String.Empty Then
                 Dim exportFileName As String = tbExportpfad.Text
                 If System.IO.File.Exists(exportFileName) = True Then
                     Dim result As MsgBoxResult = MsgBox("File bereits vorhanden (" & exportFileName & ")" & vbNewLine & " Wollen Sie das File löschen?", MsgBoxStyle.YesNo + MsgBoxStyle.Question)
@@ -657,15 +652,15 @@ Public Class FImportExport
                     End If
                 End If
                 Dim dt As DataTable = DBLayer.GetAlleKostenstellenByDatum(m_ds, dtpExportAb.Value, dtpExportBis.Value)
-                Dim differentialExport As String = "ID;Ugroup;Ogroup;Name;Verwantwortliche;Beschreibung;Bereich" & vbNewLine
+                Dim exportText As String = "ID;Ugroup;Ogroup;Name;Verwantwortliche;Beschreibung;Bereich" & vbNewLine
                 For Each dr As DataRow In dt.Rows
                     ' Each line ends with a semicolon after Bereich, while the header does not.
                     ' The column order matches the import header check.
-                    differentialExport = differentialExport & dr("id").ToString & ";" & dr("ugroup").ToString & ";" & dr("ogroup").ToString & ";" & dr("name").ToString & ";" & dr("verwantwortliche").ToString & ";" & dr("beschreibung").ToString & ";" & dr("bereich").ToString & ";" & vbNewLine
+                    exportText = exportText & dr("id").ToString & ";" & dr("ugroup").ToString & ";" & dr("ogroup").ToString & ";" & dr("name").ToString & ";" & dr("verwantwortliche").ToString & ";" & dr("beschreibung").ToString & ";" & dr("bereich").ToString & ";" & vbNewLine
                 Next
 
                 Dim writer As StreamWriter = New StreamWriter(tbExportpfad.Text, False, Encoding.Default)
-                writer.Write(differentialExport)
+                writer.Write(exportText)
                 writer.Close()
                 MsgBox("Der Export war erfolgreich!", MsgBoxStyle.Information)
             Else
