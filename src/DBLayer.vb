@@ -91,7 +91,7 @@ Public Class DBLayer
     End Function
 
     '----------------------------------------------------------------------
-    Public Shared Function InsertUpdateKostenstelle(ByVal ds As TORTERIODataSource, ByVal dr As DataRow, ByVal Ins As Boolean, ByVal FromImport As Boolean, ByVal StellenKostenID As Integer) As Boolean
+    Public Shared Function InsertUpdateKostenstelle(ByVal ds As TORTERIODataSource, ByVal dr As DataRow, ByVal Ins As Boolean, ByVal FromImport As Boolean, ByVal AnzahlStellen As Integer) As Boolean
         Try
             Dim kostenId As Object = dr("ID")
             Dim strSQL As String

@@ -189,13 +189,13 @@ Public Class FKostenEdit
 
     Private Sub cmdAdd_Click(sender As Object, e As EventArgs) Handles cmdAdd.Click
         Try
-            If tbKostenstelle.Text.ToString <> String.Empty Then
+            If tbKostenstelle.Text <> String.Empty Then
                 Dim dr As DataRow = m_dt.NewRow
                 If chkAuffuellen.Checked Then
                     ' Prefixes tbStellen zeros and keeps the rightmost tbStellen characters. With 5
                     ' places, "123" becomes "00123". A longer input loses its leftmost characters,
                     ' so "1234567" becomes "34567".
-                    dr.Item("ID") = Microsoft.VisualBasic.Strings.Right(New String("0"c, Convert.ToInt32(tbStellen.Value)) & tbKostenstelle.Text.ToString, Convert.ToInt32(tbStellen.Value))
+                    dr.Item("ID") = Microsoft.VisualBasic.Strings.Right(New String("0"c, Convert.ToInt32(tbStellen.Value)) & tbKostenstelle.Text, Convert.ToInt32(tbStellen.Value))
                 Else
                     dr.Item("ID") = tbKostenstelle.Text
                 End If
@@ -224,7 +224,7 @@ Public Class FKostenEdit
                     m_dt.Rows.Add(dr)
                     cmdSave.Enabled = True
                     cmdVerwerfen.Enabled = True
-                    FMCommon.SucheZeileUndMarkiere(Me.dgKosten, tbKostenstelle.Text.ToString, "")
+                    FMCommon.SucheZeileUndMarkiere(Me.dgKosten, tbKostenstelle.Text, "")
                 Else
                     MsgBox("Die angegebene Kostenstelle ist bereits vorhanden", MsgBoxStyle.Information)
                 End If
