@@ -33,10 +33,6 @@ Public Class ImportExportTests
         Return f
     End Function
 
-    Private Shared Function Shown(f As Form, Optional column As String = "colID") As String()
-        Return Grid(f).Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(column).Value)).ToArray()
-    End Function
-
     <Fact>
     Public Sub OpensWithoutAMessage()
         Dim f As New FImportExport(ds)

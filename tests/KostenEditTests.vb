@@ -10,10 +10,6 @@ Public Class KostenEditTests
         Return f
     End Function
 
-    Private Shared Function Ids(f As Form) As String()
-        Return Grid(f).Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells("colKostenID").Value)).ToArray()
-    End Function
-
     Private Shared Sub SetCell(dg As DataGridView, row As Integer, column As String, value As Object)
         dg.Rows(row).Cells(column).Value = value
         dg.BindingContext(dg.DataSource).EndCurrentEdit()
@@ -22,11 +18,11 @@ Public Class KostenEditTests
     <Fact>
     Public Sub ListsCurrentCostCentresOrAllWithExpiredRed()
         Dim f = Open()
-        Assert.Equal({"00100", "00200", "12345678"}, Ids(f))
+        Assert.Equal({"00100", "00200", "12345678"}, Shown(f, "colKostenID"))
         Assert.Equal("Anzahl: 3", Find(Of Label)(f, "lbAnzahl").Text)
         Assert.Equal("Rathaus,Schule,", Grid(f).Rows(0).Cells("colWirtschaftskoerper").Value)
         Find(Of CheckBox)(f, "chkShowAbgelaufene").Checked = True
-        Assert.Equal({"00100", "00200", "00400", "12345678"}, Ids(f))
+        Assert.Equal({"00100", "00200", "00400", "12345678"}, Shown(f, "colKostenID"))
         Assert.Equal("Anzahl: 4", Find(Of Label)(f, "lbAnzahl").Text)
         Dim unused = Grid(f).Rows(2).Cells("colGueltigBis").FormattedValue & Grid(f).Rows(1).Cells("colGueltigBis").FormattedValue
         Assert.Equal(Color.Red, Grid(f).Rows(2).DefaultCellStyle.BackColor)
@@ -42,7 +38,7 @@ Public Class KostenEditTests
         Click(f, "cmdAdd")
         Dim added = DirectCast(Grid(f).DataSource, DataTable).Rows.Cast(Of DataRow).Single(Function(r) r.RowState = DataRowState.Added)
         Assert.Equal("00123", added("ID"))
-        Dim newRow = Grid(f).Rows(Array.IndexOf(Ids(f), "00123"))
+        Dim newRow = Grid(f).Rows(Array.IndexOf(Shown(f, "colKostenID"), "00123"))
         Assert.IsType(Of Bitmap)(newRow.Cells("colDelete").FormattedValue)
         Assert.Equal("Anzahl: 4", Find(Of Label)(f, "lbAnzahl").Text)
         Assert.Equal("ORG-A", added("ogroup"))
@@ -110,7 +106,7 @@ Public Class KostenEditTests
         Assert.Equal(3, Grid(f).Rows.Count)
         ClickCell(Grid(f), "colDelete", 1)
         Assert.Equal(Today, CDate(Scalar(ds, "select gültigBis from T_KOSTEN where ID = '00200'")).Date)
-        Assert.Equal({"00100", "12345678"}, Ids(f))
+        Assert.Equal({"00100", "12345678"}, Shown(f, "colKostenID"))
     End Sub
 
     <Fact>

@@ -118,6 +118,11 @@ Public Module FormTools
         Return Find(Of DataGridView)(f, "dgKosten")
     End Function
 
+    ''' <summary>The values of a column of the grid, in row order.</summary>
+    Public Function Shown(f As Form, Optional column As String = "colID") As String()
+        Return Grid(f).Rows.Cast(Of DataGridViewRow).Select(Function(r) CStr(r.Cells(column).Value)).ToArray()
+    End Function
+
     Public Sub Click(parent As Control, name As String)
         Find(Of Button)(parent, name).PerformClick()
     End Sub
